@@ -1,0 +1,60 @@
+Partial Friend Class frmPrefs
+    Inherits System.Windows.Forms.Form
+#Region "Vom Windows Form-Designer generierter Code "
+    Public WithEvents _Label5_2 As System.Windows.Forms.Label
+    Public WithEvents _Label4_2 As System.Windows.Forms.Label
+    Public WithEvents _Frame5_2 As System.Windows.Forms.GroupBox
+    Public WithEvents _txtLabelOld_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelLabel_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelName_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelLayer_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelBlock_1 As System.Windows.Forms.TextBox
+    Public WithEvents _optLabelRotate_1 As System.Windows.Forms.CheckBox
+    Public WithEvents _txtLabelSymbol_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelOffset_1 As System.Windows.Forms.TextBox
+    Public WithEvents _Label9_6 As System.Windows.Forms.Label
+    Public WithEvents _Label9_5 As System.Windows.Forms.Label
+    Public WithEvents _Label4_1 As System.Windows.Forms.Label
+    Public WithEvents _Label5_1 As System.Windows.Forms.Label
+    Public WithEvents _Label6_1 As System.Windows.Forms.Label
+    Public WithEvents _Label7_1 As System.Windows.Forms.Label
+    Public WithEvents _Label8_1 As System.Windows.Forms.Label
+    Public WithEvents _Label9_1 As System.Windows.Forms.Label
+    Public WithEvents _Frame5_1 As System.Windows.Forms.GroupBox
+    Public WithEvents _txtLabelOld_0 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelLabel_0 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelOffset_0 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelSymbol_0 As System.Windows.Forms.TextBox
+    Public WithEvents _optLabelRotate_0 As System.Windows.Forms.CheckBox
+    Public WithEvents _txtLabelBlock_0 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelLayer_0 As System.Windows.Forms.TextBox
+    Public WithEvents _txtLabelName_0 As System.Windows.Forms.TextBox
+    Public WithEvents _Label9_4 As System.Windows.Forms.Label
+    Public WithEvents _Label9_3 As System.Windows.Forms.Label
+    Public WithEvents _Label9_0 As System.Windows.Forms.Label
+    Public WithEvents _Label8_0 As System.Windows.Forms.Label
+    Public WithEvents _Label7_0 As System.Windows.Forms.Label
+    Public WithEvents _Label6_0 As System.Windows.Forms.Label
+    Public WithEvents _Label5_0 As System.Windows.Forms.Label
+    Public WithEvents _Label4_0 As System.Windows.Forms.Label
+    Public WithEvents _Frame5_0 As System.Windows.Forms.GroupBox
+    Public WithEvents btnCancel As System.Windows.Forms.Button
+    Public WithEvents btnOk As System.Windows.Forms.Button
+    Public WithEvents lblBerichtsformat As System.Windows.Forms.Label
+    Public WithEvents Frame5 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents Label4 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label5 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label6 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label7 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label8 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label9 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents optLabelRotate As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents txtLabelBlock As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelLabel As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelLayer As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelName As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelOffset As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelOld As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtLabelSymbol As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+#End Region
+End Class

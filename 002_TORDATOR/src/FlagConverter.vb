@@ -56,9 +56,25 @@ Public Class FlagConverter
     End Sub
 
     Private Sub replaceBlock(flag As Flag)
-        Dim oSketchBlockInst As SketchBlockInstance = getFlag(CStr(flag.id), "anything")
+        Dim oSketchBlockInst As SketchBlockInstance = getFlag(CStr(flag.id))
+        If oSketchBlockInst Is Nothing Then Exit Sub
+        ' Lage, Winkel, Position und Text-Lage des alten Blocks merken (wie changeBlockDefinition)
+        Dim x As Double = oSketchBlockInst.InstancePosition.ArrayData(0)
+        Dim y As Double = oSketchBlockInst.InstancePosition.ArrayData(1)
+        Dim angle As Double = oSketchBlockInst.Angle
+        Dim sPos As String = oSketchBlockInst.GetAttributeValue("pos")
+        Dim notePos(2) As Double
+        Dim noteAngle As Double
+        Dim sProp As String = GetProp(oDoc, CStr(flag.id))
+        ' Beim Marken-Block ohne Text (komplexe Marke) bleibt die Text-Lage 0; copyDiagFlag braucht sie dort nicht.
+        If oSketchBlockInst.Definition.GetNoteCount > 0 Then
+            notePos = oSketchBlockInst.Definition.GetNotes(0).GetAnnotation().GetPosition
+            noteAngle = oSketchBlockInst.Definition.GetNotes(0).Angle
+        End If
 
         deleteFlag(CStr(flag.id))
+        copyDiagFlag(flag.flagType, x, y, angle, flag.id, sPos, notePos(0), notePos(1), noteAngle)
+        SetProp(oDoc, CStr(flag.id), sProp)
 
     End Sub
 

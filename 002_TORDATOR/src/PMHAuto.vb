@@ -201,6 +201,45 @@ err:
 
     End Sub
 
+    Private Sub AfterClose() Implements SWPublished.PropertyManagerPage2Handler2.AfterClose
+        Dim vSheets As Object
+        Dim sSheet As String
+        Dim swView As LanroLio.View
+        Dim views As New List(Of LanroLio.View)
+        Dim i As Short
+        trcMsg("PMHAuto.AfterClose() begin")
+        On Error GoTo err
+        If Not bOk Then Exit Sub
+        ' Neue Marken werden hinter der letzten vorhandenen nummeriert.
+        ix = GetNextFlagID(oDoc)
+        If bAll Then
+            sSheet = oDoc.GetCurrentSheet.GetName
+            vSheets = oDoc.GetSheetNames
+            For i = 0 To UBound(vSheets)
+                oDoc.ActivateSheet(vSheets(i))
+                ' Die erste Ansicht ist das Blatt selbst.
+                swView = oDoc.GetFirstView.GetNextView
+                Do While Not swView Is Nothing
+                    flagsForView(swView, oDoc)
+                    swView = swView.GetNextView
+                Loop
+            Next
+            oDoc.ActivateSheet(sSheet)
+        Else
+            For i = 1 To nSelCnt
+                views.Add(oDoc.SelectionManager.GetSelectedObject5(i))
+            Next
+            For Each swView In views
+                flagsForView(swView, oDoc)
+            Next
+        End If
+        trcMsg("PMHAuto.AfterClose() end")
+        Exit Sub
+err:
+        errMsg(Err, "PMHAuto", "AfterClose")
+        trcMsg("PMHAuto.AfterClose() end")
+    End Sub
+
     'Macht die Flags
     Private Sub flagsForView(ByRef swView As LanroLio.View, ByRef oDrw As DrawingDoc)
         Dim moAnn As Annotation

@@ -809,7 +809,7 @@ ErrorTrap:
 
         ' The warning is shown before the cancel check, so it also appears when the page is
         ' cancelled.
-        If prefLang = "german" Then
+        If prefLang = "German" Then
             strCap = "Achtung:" & vbCrLf & _
                         "In Bruchkantenansichten sind die Prüfmarken nicht mit der Zeichnung verknüpft." & vbCrLf & _
                         "Wenn Sie die Zeichung bewegen, werden die Prüfmarken sich nicht verschieben!"

@@ -254,7 +254,7 @@ Partial Public Class PMHReport
         genTol = groupGenTol.AddControl(4, 1, lstrGeneral_Tolerance, 1, 3, lstrhint_generaltolerance)
         calcGenTol = groupGenTol.AddControl(5, 2, lstrCalcGenTol, 1, 3, lstrhint_generaltolerance_calc)
 
-        calcTol = groupGenTol.AddControl(1, 2, lstrCalcTol, 1, 3, lstrhint_tolerances)
+        calcTol = groupGenTol.AddControl(13, 2, lstrCalcTol, 1, 3, lstrhint_tolerances)
 
         'qdas
 
@@ -604,7 +604,7 @@ errorHandler:   '****************************************
                         ' "R" gives 203, "°" gives 201, and anything else 200. "R" is tested
                         ' before "°", so a text containing both gets 203.
                         If valueTable(i, 2).Contains("Ø") Then
-                            any_round = Replace(any_round, "Ø", " ")
+                            any_round = Replace(valueTable(i, 2), "Ø", " ")
                             round_symbol = "202" 'bohrung
                         Else
                             If valueTable(i, 2).Contains("°") Or valueTable(i, 2).Contains("R") Then
@@ -669,12 +669,12 @@ errorHandler:   '****************************************
                             While test(1).Length <> 3
                                 test(1) = test(1) & "0"
                             End While
-                            help_upper = help_upper & test(1)
+                            help_upper = test(0) & "," & test(1)
 
                         Else
                             If test(1).Length > 3 Then
                                 test(1) = Math.Round(CDbl(test(1)), 3)
-                                help_upper = help_upper & test(1)
+                                help_upper = test(0) & "," & test(1)
                             Else
                                 help_upper = valueTable(i, 4)
                             End If
@@ -695,7 +695,7 @@ errorHandler:   '****************************************
 
                     If test.Length > 1 Then
                         If test(1).Length <> 6 Then
-                            While test(1).Length <> 6
+                            While test(1).Length < 6
                                 test(1) = test(1) & "0"
                             End While
                             help_lower = test(0) & "," & test(1)
@@ -716,7 +716,7 @@ errorHandler:   '****************************************
 
                     If test.Length > 1 Then
                         If test(1).Length <> 6 Then
-                            While test(1).Length <> 6
+                            While test(1).Length < 6
                                 test(1) = test(1) & "0"
                             End While
                             pm_DIMTOLCALCU = test(0) & "," & test(1)
@@ -747,10 +747,10 @@ errorHandler:   '****************************************
 
                     If test.Length > 1 Then
                         If test(1).Length <> 3 Then
-                            While test(1).Length <> 3
+                            While test(1).Length < 3
                                 test(1) = test(1) & "0"
                             End While
-                            pm_DIMTOLCALCU = test(0) & "," & test(1)
+                            pm_DIMTOLL = test(0) & "," & test(1)
                         Else
                             pm_DIMTOLCALCU = valueTable(i, 4)
                         End If
@@ -775,10 +775,10 @@ errorHandler:   '****************************************
 
                     If test.Length > 1 Then
                         If test(1).Length <> 3 Then
-                            While test(1).Length <> 3
+                            While test(1).Length < 3
                                 test(1) = test(1) & "0"
                             End While
-                            pm_DIMTOLCALCU = test(0) & "," & test(1)
+                            pm_DIMTOLU = test(0) & "," & test(1)
                         Else
                             pm_DIMTOLCALCU = valueTable(i, 4)
                         End If

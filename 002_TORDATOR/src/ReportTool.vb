@@ -555,6 +555,7 @@ err:
         Dim yTmp As Double
         Dim angleTmp As Double
         Dim countTmp As String
+        Dim posTmp As String
         Dim propertyTmp As String
 
         sketchBlockDefs = theApp.ActiveDoc.SketchManager.GetSketchBlockDefinitions
@@ -571,6 +572,7 @@ err:
                     y = oInstance.InstancePosition.ArrayData(1)
                     angle = oInstance.Angle
                     countTmp = oInstance.GetAttributeValue("count")
+                    posTmp = oInstance.GetAttributeValue("pos")
                     objPoint = block.GetNotes
                     oNote = objPoint(0)
                     objPos = oNote.GetAnnotation().GetPosition
@@ -580,7 +582,7 @@ err:
                     theApp.ActiveDoc.ClearSelection2(True)
                     oInstance.Select(True, Nothing)
                     theApp.ActiveDoc.DeleteSelection(False)
-                    copyDiagFlag(newBlockName, x, y, angle, countTmp, countTmp, xTmp, yTmp, angleTmp)
+                    copyDiagFlag(newBlockName, x, y, angle, countTmp, posTmp, xTmp, yTmp, angleTmp)
                     propertyTmp = GetProp(theApp.ActiveDoc, countTmp)
                     Call setProp(theApp.ActiveDoc, countTmp, propertyTmp & "|" & countTmp)
                 Next k
@@ -740,6 +742,7 @@ err:
         hideFlagsX = Not hideFlagsX
         layerMgr = theApp.ActiveDoc.GetLayerManager
         layerTmp = layerMgr.GetLayer(prefUserLayerName)
+        layerTmp.Visible = hideFlagsX
         setVisible("Sonstige", hideFlagsX)
     End Sub
     Public Sub anSetGenTol()
@@ -758,5 +761,17 @@ err:
         frmMailSupport = New frm_mail_support
         frmMailSupport.ShowDialog()
     End Sub
+
+    'Freigabe der Menüpunkte: 1 (aktiv) bei offener Zeichnung, sonst 0 (grau).
+    Public Function DocNONE_ItemUpdate() As Integer
+        If theApp Is Nothing Then Return 0
+        If TypeOf theApp.ActiveDoc Is DrawingDoc Then Return 1
+        Return 0
+    End Function
+
+    'Text für die Meldung "Kein gültiger Lizenzcode": nur ein Verweis aus Produkt und Seriennummer, kein Lizenzcode.
+    Private Function checkCode(ByVal sCode As String, ByVal sProduct As String, ByVal sSerial As String) As String
+        Return sProduct & "-" & sSerial
+    End Function
 
 End Class

@@ -125,7 +125,7 @@ Partial Friend Class frmPrefs
 		
 	End Sub
 	
-	Private Sub activeTolTable_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub activeTolTable_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles activeTolTable.CheckStateChanged
 		
 		' The placeholder is expanded only when the box becomes checked. Unchecking does not put
 		' it back. For example, "<INSTALLDIR>\tol.csv" with prefHomePath "C:\App" becomes
@@ -137,7 +137,7 @@ Partial Friend Class frmPrefs
 		
 	End Sub
 	
-	Private Sub activeUserTolTable_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub activeUserTolTable_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles activeUserTolTable.CheckStateChanged
 		
 		If activeUserTolTable.CheckState = System.Windows.Forms.CheckState.Checked Then 
 			txtUserTolTable.Text = Replace(txtUserTolTable.Text, "<INSTALLDIR>", prefHomePath)

@@ -177,6 +177,7 @@ Partial Friend Class frmPrefs
 
             'Tiff Resolution'
             WritePrivateProfileString("General", "Tiff_DPI", txt_DPI.Text, prefIniFile)
+            prefDPI = txt_DPI.Text
 
             ' Index 0 is Mass and 1 is Funktion, matching the order the items are added in
             ' frmPrefs_Load. With nothing selected, the default key is left unchanged.
@@ -208,9 +209,9 @@ Partial Friend Class frmPrefs
             prefExcelPosY = txtExcelPosY.Text
 
 
-            ' Distance_1 holds the y offset and Distance_2 the x offset.
-            WritePrivateProfileString("General", "Distance_1", txt_yOff.Text, prefIniFile)
-            WritePrivateProfileString("General", "Distance_2", txt_xOFF.Text, prefIniFile)
+            ' Distance_1 holds the x offset and Distance_2 the y offset, as initGlobalVars reads them.
+            WritePrivateProfileString("General", "Distance_1", txt_xOFF.Text, prefIniFile)
+            WritePrivateProfileString("General", "Distance_2", txt_yOff.Text, prefIniFile)
             y_offset = txt_yOff.Text
             x_Offset = txt_xOFF.Text
 
@@ -457,12 +458,13 @@ Partial Friend Class frmPrefs
         End If
 
         'QDAS'
-        Me.txtTeilebzg.Text = qdas_Teilebezeichnung
-        Me.txtTeilenr.Text = qdas_Teilenummer
-        Me.txtTeileAenderungstand.Text = qdas_aenderungsstand_part
-        Me.txtZeichnungsnr.Text = qdas_Zeichnungsnummer
-        Me.txtZeichnungsaend.Text = qdas_Zeichnungsänderung
-        Me.txtBemerkung.Text = qdas_Bemerkung
+        ' The boxes show the property names kept in the INI; after btnOk the qdas_ globals hold the values.
+        Me.txtTeilebzg.Text = getString("QDAS", "Teilebzg", "", prefIniFile)
+        Me.txtTeilenr.Text = getString("QDAS", "Teilenr", "", prefIniFile)
+        Me.txtTeileAenderungstand.Text = getString("QDAS", "TeileAenderungstand", "", prefIniFile)
+        Me.txtZeichnungsnr.Text = getString("QDAS", "Zeichnungsnr", "", prefIniFile)
+        Me.txtZeichnungsaend.Text = getString("QDAS", "Zeichnungsaend", "", prefIniFile)
+        Me.txtBemerkung.Text = getString("QDAS", "Bemerkung", "", prefIniFile)
 
 
         Call setLabelText()
@@ -472,7 +474,7 @@ Partial Friend Class frmPrefs
     ''' Checked selects the _2 variants of both Word templates, and unchecked selects the plain
     ''' ones.
     ''' </summary>
-    Private Sub optExtTolValues_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optExtTolValues_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optExtTolValues.CheckStateChanged
 
         If Me.optExtTolValues.CheckState = CheckState.Checked Then
             Me.txtEMPBDot.Text = "empb_2.dot"
@@ -499,8 +501,6 @@ Partial Friend Class frmPrefs
 
 
         Me.lbl_TiffDPI.Text = lstrLBTiff_DPI
-        ' btnOk writes Tiff_DPI to the INI but does not set prefDPI, so until prefDPI is reloaded
-        ' elsewhere this box shows its earlier value.
         Me.txt_DPI.Text = prefDPI
         Me.Label9(4).Text = lstrLBAlt
         Me.Label9(6).Text = lstrLBAlt

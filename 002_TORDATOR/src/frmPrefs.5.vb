@@ -144,7 +144,7 @@ Partial Friend Class frmPrefs
     End Sub
     Private Sub txtExcelPosY_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelPosY.MouseHover
         ToolTip1.OwnerDraw = True
-        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosX, txtExcelPosX.PointToClient(Control.MousePosition))
+        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosY, txtExcelPosY.PointToClient(Control.MousePosition))
         ToolTip1.OwnerDraw = False
     End Sub
     Private Sub txtExcelXlt_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelXlt.MouseHover

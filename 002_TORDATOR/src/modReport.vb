@@ -84,6 +84,7 @@ Module modReport
                 sMaxToleranceText = ""
                 sLowerTolerance = "0"
                 sUpperTolerance = "0"
+                sNominalValue = "" : sDimName = "" : LetterLeft = "0" : LetterTop = "0"
                 If frmMessage IsNot Nothing Then
                     frmMessage.frm_message_progressbar.Visible = True
                     frmMessage.Height = 108

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
-Imports VB6 = Microsoft.VisualBasic.Compatibility
+Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Imports Microsoft.VisualBasic.FileIO
 Imports LanroLio
 Imports SwConst
@@ -115,12 +115,13 @@ ErrHandler:
 		Static messageFlag As Integer = 1
 		
 		lngValueLen = GetPrivateProfileString(txtSection, txtKey, txtValue, strtemp, strtemp.Capacity, txtFilename)
-		' When the result length is 0, the return value stays Nothing rather than becoming
-		' txtValue.
+		' When the result length is 0 (empty or missing entry with an empty default), the return
+		' value is "".
 		If lngValueLen > 0 Then
 			getString = Left(strtemp.ToString, lngValueLen)
 			getString = getString
 		Else
+			getString = ""
 			If prefLang = "German" And messageFlag = 1 And Not lngValueLen = 0 Then
 				messageFlag = messageFlag + 1
 				MessageBox.Show("Aus INI Datei kann nicht gelesen werden. Entweder der Eintrag existiert nicht oder Sie haben nicht genug Schreib/Leserechte.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -461,4 +462,172 @@ ErrHandler:
 		trcMsg("deleteAll() end")
 		Exit Sub
 	End Sub
+
+    ' --------------------------------------------------------------------------------
+    ' Verwaltete Fassungen der Windows-DLL-Aufrufe (kernel32, advapi32, user32), gleiche Namen
+    ' und Signaturen: INI-Dateien als Text, Registry über Microsoft.Win32.Registry.
+
+    Private Function iniLines(ByVal lpFileName As String) As List(Of String)
+        iniLines = New List(Of String)
+        If System.IO.File.Exists(lpFileName) Then iniLines.AddRange(System.IO.File.ReadAllLines(lpFileName, System.Text.Encoding.Default))
+    End Function
+
+    ' Abschnitt und Schlüssel ohne Groß-/Kleinschreibung suchen (-1: fehlt); endLine: Ende des Abschnitts.
+    Private Sub iniFind(ByVal lines As List(Of String), ByVal section As String, ByVal key As String, ByRef secLine As Integer, ByRef keyLine As Integer, ByRef endLine As Integer)
+        Dim i As Integer
+        Dim t As String
+        secLine = -1 : keyLine = -1 : endLine = lines.Count
+        For i = 0 To lines.Count - 1
+            t = lines(i).Trim()
+            If t.StartsWith("[") Then
+                If secLine >= 0 Then endLine = i : Exit For
+                If t.IndexOf("]") > 0 AndAlso String.Compare(t.Substring(1, t.IndexOf("]") - 1).Trim(), section, True) = 0 Then secLine = i
+            ElseIf secLine >= 0 And keyLine < 0 And key IsNot Nothing And t.IndexOf("=") > 0 Then
+                If String.Compare(t.Substring(0, t.IndexOf("=")).Trim(), key, True) = 0 Then keyLine = i
+            End If
+        Next
+    End Sub
+
+    Public Function GetPrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+        Dim lines As List(Of String) = iniLines(lpFileName)
+        Dim secLine, keyLine, endLine As Integer
+        Dim v As String = RTrim(lpDefault)
+        iniFind(lines, lpApplicationName, lpKeyName, secLine, keyLine, endLine)
+        If keyLine >= 0 Then
+            v = lines(keyLine).Substring(lines(keyLine).IndexOf("=") + 1).Trim()
+            ' Wert in passenden Anführungszeichen ohne diese
+            If v.Length >= 2 AndAlso (v(0) = """"c Or v(0) = "'"c) AndAlso v(v.Length - 1) = v(0) Then v = v.Substring(1, v.Length - 2)
+        End If
+        If v.Length > nSize - 1 Then v = v.Substring(0, Math.Max(nSize - 1, 0))
+        lpReturnedString.Length = 0
+        lpReturnedString.Append(v)
+        Return v.Length
+    End Function
+
+    ' Schlüssel schreiben (legt Datei, Abschnitt und Schlüssel an); lpString Nothing löscht den
+    ' Schlüssel, lpKeyName Nothing den Abschnitt. 0 bei Fehler.
+    Public Function WritePrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+        Dim secLine, keyLine, endLine As Integer
+        Try
+            Dim lines As List(Of String) = iniLines(lpFileName)
+            iniFind(lines, lpApplicationName, lpKeyName, secLine, keyLine, endLine)
+            If lpKeyName Is Nothing Then
+                If secLine >= 0 Then lines.RemoveRange(secLine, endLine - secLine)
+            ElseIf lpString Is Nothing Then
+                If keyLine >= 0 Then lines.RemoveAt(keyLine)
+            ElseIf keyLine >= 0 Then
+                lines(keyLine) = lpKeyName & "=" & lpString
+            ElseIf secLine >= 0 Then
+                While endLine > secLine + 1 AndAlso lines(endLine - 1).Trim() = ""
+                    endLine = endLine - 1
+                End While
+                lines.Insert(endLine, lpKeyName & "=" & lpString)
+            Else
+                lines.Add("[" & lpApplicationName & "]")
+                lines.Add(lpKeyName & "=" & lpString)
+            End If
+            System.IO.File.WriteAllLines(lpFileName, lines, System.Text.Encoding.Default)
+            Return 1
+        Catch
+            Return 0
+        End Try
+    End Function
+
+    ' Offene Registry-Schlüssel unter ihrem Handle.
+    Private regKeys As New System.Collections.Generic.Dictionary(Of Integer, RegistryKey)
+    Private regNextHandle As Integer = 1
+
+    Public Function RegOpenKeyEx(ByVal hKey As Integer, ByVal lpSubKey As String, ByVal ulOptions As Integer, ByVal samDesired As Integer, ByRef phkResult As Integer) As Integer
+        Dim oRoot As RegistryKey = Nothing
+        Dim oKey As RegistryKey
+        Select Case hKey
+            Case &H80000000 : oRoot = Registry.ClassesRoot
+            Case &H80000001 : oRoot = Registry.CurrentUser
+            Case &H80000002 : oRoot = Registry.LocalMachine
+            Case &H80000003 : oRoot = Registry.Users
+            Case Else
+                If Not regKeys.TryGetValue(hKey, oRoot) Then Return 6 'ERROR_INVALID_HANDLE
+        End Select
+        Try
+            oKey = oRoot.OpenSubKey(lpSubKey, (samDesired And &H2) <> 0) 'KEY_SET_VALUE: beschreibbar
+        Catch
+            Return 5 'ERROR_ACCESS_DENIED
+        End Try
+        If oKey Is Nothing Then Return 2 'ERROR_FILE_NOT_FOUND
+        phkResult = regNextHandle
+        regKeys.Add(regNextHandle, oKey)
+        regNextHandle = regNextHandle + 1
+        Return 0
+    End Function
+
+    ' lpData erhält den Wert am Anfang des Puffers, lpcbData seine Länge (REG_SZ mit Null am Ende,
+    ' REG_DWORD als vier Zeichen, niederwertiges Byte zuerst).
+    Public Function RegQueryValueEx(ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As String, ByRef lpcbData As Integer) As Integer
+        Dim oKey As RegistryKey = Nothing
+        Dim v As Object
+        Dim s As String
+        Dim n As Integer
+        If Not regKeys.TryGetValue(hKey, oKey) Then Return 6
+        v = oKey.GetValue(lpValueName)
+        If v Is Nothing Then Return 2
+        If TypeOf v Is Integer Then
+            n = CInt(v)
+            lpType = 4
+            s = ChrW(n And &HFF) & ChrW((n >> 8) And &HFF) & ChrW((n >> 16) And &HFF) & ChrW((n >> 24) And &HFF)
+        Else
+            lpType = 1
+            s = CStr(v) & ChrW(0)
+        End If
+        If Len(s) > lpcbData Then
+            lpcbData = Len(s)
+            Return 234 'ERROR_MORE_DATA
+        End If
+        lpData = s & Mid(lpData, Len(s) + 1)
+        lpcbData = Len(s)
+        Return 0
+    End Function
+
+    Public Function RegSetValueExString(ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpValue As String, ByVal cbData As Integer) As Integer
+        Dim oKey As RegistryKey = Nothing
+        If Not regKeys.TryGetValue(hKey, oKey) Then Return 6
+        Try
+            oKey.SetValue(lpValueName, lpValue, If(dwType = 2, RegistryValueKind.ExpandString, RegistryValueKind.String))
+        Catch
+            Return 5
+        End Try
+        Return 0
+    End Function
+
+    Public Function RegCloseKey(ByVal hKey As Integer) As Integer
+        Dim oKey As RegistryKey = Nothing
+        If Not regKeys.TryGetValue(hKey, oKey) Then Return 6
+        oKey.Close()
+        regKeys.Remove(hKey)
+        Return 0
+    End Function
+
+    ' Fenster verschieben/Größe setzen (SWP_NOSIZE = 1, SWP_NOMOVE = 2, SWP_NOZORDER = 4);
+    ' hWndInsertAfter -1/-2: immer im Vordergrund ein/aus.
+    Public Function SetWindowPos(ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
+        Dim oCtl As System.Windows.Forms.Control = System.Windows.Forms.Control.FromHandle(New IntPtr(hwnd))
+        If oCtl Is Nothing Then Return 0
+        If (wFlags And &H2) = 0 Then oCtl.Location = New System.Drawing.Point(x, y)
+        If (wFlags And &H1) = 0 Then oCtl.Size = New System.Drawing.Size(cx, cy)
+        If TypeOf oCtl Is System.Windows.Forms.Form And (wFlags And &H4) = 0 And (hWndInsertAfter = -1 Or hWndInsertAfter = -2) Then
+            CType(oCtl, System.Windows.Forms.Form).TopMost = (hWndInsertAfter = -1)
+        End If
+        Return 1
+    End Function
+
+    ' Fensterrechteck in Bildschirmkoordinaten.
+    Public Function GetWindowRect(ByVal hwnd As Integer, ByRef lpRect As RECT) As Integer
+        Dim oCtl As System.Windows.Forms.Control = System.Windows.Forms.Control.FromHandle(New IntPtr(hwnd))
+        If oCtl Is Nothing Then Return 0
+        Dim r As System.Drawing.Rectangle = If(oCtl.Parent Is Nothing, oCtl.Bounds, oCtl.Parent.RectangleToScreen(oCtl.Bounds))
+        lpRect.Left_Renamed = r.Left
+        lpRect.Top = r.Top
+        lpRect.Right_Renamed = r.Right
+        lpRect.Bottom = r.Bottom
+        Return 1
+    End Function
 End Module

@@ -124,7 +124,7 @@ vbError:
 
 
     ' --------------------------------------------------------------------------------
-    Function exitsDocVar(ByVal name As String, ByRef doc) As Boolean
+    Function exitsDocVar(ByVal name As String, ByRef doc As Object) As Boolean
         'Variable die ausgelesen werden. Sollten auch in der SW-Datei vorhanden sein
         Dim elm
         exitsDocVar = False
@@ -450,5 +450,90 @@ vberror:
         Dim max As Double
         Dim end_Renamed As Boolean
     End Structure
+
+    ' --------------------------------------------------------------------------------
+    ' Alle Blockinstanzen mit Attribut "count" (eine Marke kann mehrere Instanzen haben)
+    Private Function getFlagInstances() As List(Of SketchBlockInstance)
+        Dim lst As New List(Of SketchBlockInstance)
+        Dim vDefs, vInst As Object
+        Dim i, j As Short
+        vDefs = theApp.ActiveDoc.SketchManager.GetSketchBlockDefinitions
+        If Not IsNothing(vDefs) Then
+            For i = 0 To UBound(vDefs)
+                vInst = vDefs(i).GetInstances
+                If Not IsNothing(vInst) Then
+                    For j = 0 To UBound(vInst)
+                        If vInst(j).GetAttributeValue("count") <> "" Then lst.Add(vInst(j))
+                    Next
+                End If
+            Next
+        End If
+        getFlagInstances = lst
+    End Function
+
+    ' Marke sFrom (Dateieigenschaft und "count" der Blöcke) nach sTo verschieben
+    Private Sub moveFlag(ByVal sFrom As String, ByVal sTo As String, ByRef lst As List(Of SketchBlockInstance))
+        Dim oInst As SketchBlockInstance
+        For Each oInst In lst
+            If oInst.GetAttributeValue("count") = sFrom Then oInst.SetAttributeValue("count", sTo)
+        Next
+        If GetProp(theApp.ActiveDoc, sFrom) <> "" Then SetProp(theApp.ActiveDoc, sTo, GetProp(theApp.ActiveDoc, sFrom))
+        DelProp(theApp.ActiveDoc, sFrom)
+    End Sub
+
+    ' Platz für Marke Id schaffen: alle Marken ab Id um eins nach oben, die höchste zuerst
+    Sub makeGapAt(ByVal Id As String)
+        On Error GoTo vberror
+        trcMsg("makeGapAt(" & Id & ") begin")
+        Dim lst As List(Of SketchBlockInstance) = getFlagInstances()
+        Dim i As Short
+        For i = GetNextFlagID(theApp.ActiveDoc) - 1 To CShort(Id) Step -1
+            moveFlag(CStr(i), CStr(i + 1), lst)
+        Next
+        trcMsg("makeGapAt() end")
+        Exit Sub
+vberror:
+        errMsg(Err, "modTools", "makeGapAt")
+        trcMsg("makeGapAt() end")
+    End Sub
+
+    ' Alle Marken lückenlos von 1 an neu nummerieren
+    Sub reNumber()
+        On Error GoTo vberror
+        trcMsg("reNumber() begin")
+        Dim lst As List(Of SketchBlockInstance) = getFlagInstances()
+        Dim sNew As String = "0"
+        Dim i As Short
+        For i = 1 To GetNextFlagID(theApp.ActiveDoc) - 1
+            If GetProp(theApp.ActiveDoc, CStr(i)) <> "" Then
+                sNew = increment(sNew, 1, 1)
+                If sNew <> CStr(i) Then moveFlag(CStr(i), sNew, lst)
+            End If
+        Next
+        trcMsg("reNumber() end")
+        Exit Sub
+vberror:
+        errMsg(Err, "modTools", "reNumber")
+        trcMsg("reNumber() end")
+    End Sub
+
+    ' Marken eines Typs ein-/ausblenden; "Sonstige": Marken ohne eingestellten Typ
+    Sub setVisible(ByVal flagTypeName As String, ByVal visible As Boolean)
+        On Error GoTo vberror
+        trcMsg("setVisible(" & flagTypeName & ", " & CStr(visible) & ") begin")
+        Dim oInst As SketchBlockInstance
+        Dim sType As String
+        For Each oInst In getFlagInstances()
+            sType = Split(GetProp(theApp.ActiveDoc, oInst.GetAttributeValue("count")), "|")(0)
+            If sType = flagTypeName Or (flagTypeName = "Sonstige" And Not getFlagType(sType).used) Then
+                oInst.Visible = visible
+            End If
+        Next
+        trcMsg("setVisible() end")
+        Exit Sub
+vberror:
+        errMsg(Err, "modTools", "setVisible")
+        trcMsg("setVisible() end")
+    End Sub
 
 End Module

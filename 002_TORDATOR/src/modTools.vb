@@ -105,6 +105,33 @@ Partial Module modTools
 
     Public arrList_ISO As ArrayList
 
+    Public hideFlagsA As Boolean
+    Public hideFlagsB As Boolean
+    Public hideFlagsX As Boolean
+    Public pmpInsert As PMHInsert
+    Public pmpReport As PMHReport
+    Public pmpReportExcel As PMHReportExcel
+    Public pmpAuto As PMHAuto
+    Public pmpDelete As PMHDelete
+    Public prefPicture As Boolean
+    Public Value_Report_Tiffs As Integer
+    Public vSheetNames As Object
+    Public vSheetNames_for_Print() As String
+    Public qdas_chbx_filename As Boolean
+    Public prefXPosFlagList As Integer
+    Public prefYPosFlagList As Integer
+    Public rm As System.Resources.ResourceManager
+
+    'Control-Ids der Seite PMHDelete.
+    Public Enum ePageIds
+        ID_FLAGDEL_GROUP = 1
+        ID_FLAGDEL_SELBOX
+        ID_FLAGDEL_GROUPELEMENTS
+        ID_FLAGDEL_CB_ALL
+        ID_FLAGDEL_CB_UNUSED
+        ID_FLAGDEL_CB_GRP
+    End Enum
+
 
     'Initialisiert die globalen Variablen.
     '
@@ -112,6 +139,7 @@ Partial Module modTools
 
         ' The classes are listed in the order f, m, c, v. This is the same order as the first
         ' index of genTol, degTol and rufTol, where 0 = f and 3 = v.
+        arrList_ISO = New ArrayList
         arrList_ISO.Add("DIN ISO 2768-1 f")
         arrList_ISO.Add("DIN ISO 2768-1 m")
         arrList_ISO.Add("DIN ISO 2768-1 c")
@@ -232,8 +260,8 @@ Partial Module modTools
 
         prefExcel_endpages = getString("General", "excel_endpages", "0", prefIniFile)
 
-        pref_QDAS_Dir = getString("Default", "qdasdir", prefHomePath & "\data", prefIniFile)
-        pref_QDAS_name = getString("Default", "qdasfile", "QDAS", prefIniFile)
+        pref_QDAS_Dir = getString("General", "qdasdir", prefHomePath & "\data", prefIniFile)
+        pref_QDAS_name = getString("General", "qdasfile", "QDAS", prefIniFile)
         prefExcel_Row = getString("General", "excelrow", "1", prefIniFile)
         prefExcel_endpages = getString("General", "excel_endpages", "0", prefIniFile)
         prefUserLayerName = getString("General", "UserLayerName", "Sonstige", prefIniFile)
@@ -243,6 +271,9 @@ Partial Module modTools
         x_Offset = getString("General", "Distance_1", "8", prefIniFile)
         y_offset = getString("General", "Distance_2", "4", prefIniFile)
         prefDPI = getString("General", "Tiff_DPI", "50", prefIniFile)
+        'Position der Markenliste
+        prefXPosFlagList = getString("Dialog", "XPosFlagList", "0", prefIniFile)
+        prefYPosFlagList = getString("Dialog", "YPosFlagList", "0", prefIniFile)
 
         prefLicenceCode = getString("Security", "LicenceCode", "Demoversion", prefIniFile)
         prefLicenceType = getString("Security", "LicenceType", "Demoversion", prefIniFile)
@@ -255,6 +286,7 @@ Partial Module modTools
         qdas_Bemerkung = getString("QDAS", "Bemerkung", "", prefIniFile)
         qdas_Zeichnungsnummer = getString("QDAS", "Zeichnungsnr", "", prefIniFile)
         qdas_file_path = getString("QDAS", "qdas_file_path", prefHomePath, prefIniFile)
+        qdas_chbx_filename = CType(getString("QDAS", "qdas_chbx_filename", "false", prefIniFile), Boolean)
         pref_SectorXSize = getString("QDAS", "SectorXSize", prefHomePath, prefIniFile)
         pref_SectorYSize = getString("QDAS", "SectorYSize", prefHomePath, prefIniFile)
 
@@ -448,11 +480,11 @@ Partial Module modTools
     ''' <summary>
     ''' Filled only by initGlobalVars, so lookups before it has run find no values.
     ''' </summary>
-    Private genTol(,) As Double
-    Private degTol(,) As Double
-    Private rufTol(,) As Double
+    Private genTol(3, 7) As Double
+    Private degTol(3, 4) As Double
+    Private rufTol(3, 2) As Double
 
-    Public prefFlags() As tFlag
+    Public prefFlags(30) As tFlag
 
 
     ''' <summary>

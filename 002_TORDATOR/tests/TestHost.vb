@@ -1,0 +1,37 @@
+' Test host: does the CAD system's part for the tests. It installs a copy of the home folder as the installer
+' would, opens a drawing in the CAD stand-in and does what ReportTool.ConnectToSW does after the licence check.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module TestHost
+    Public ReadOnly Here As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ' Kopie des Home-Ordners in einem Temp-Ordner, Registry-Wert "home" darauf.
+    Function InstallHome() As String
+        Dim home = Path.Combine(Path.GetTempPath(), "tordator-home-" & Guid.NewGuid().ToString("N"))
+        For Each f In Directory.GetFiles(Path.Combine(Here, "home"), "*", SearchOption.AllDirectories)
+            Dim target = Path.Combine(home, f.Substring(Path.Combine(Here, "home").Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target)
+        Next
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\SOLDAFEN-SOLUTION\TORDATOR 2010").SetValue("home", home)
+        Return home
+    End Function
+
+    ' Startet das Add-in hinter der Lizenzprüfung auf einer Kopie der Zeichnung aus tests/data.
+    Function Start(Optional drawing As String = "flags.drw") As ReportTool
+        InstallHome()
+        Dim copy = Path.Combine(Path.GetTempPath(), "tordator-" & Guid.NewGuid().ToString("N") & ".drw")
+        File.Copy(Path.Combine(Here, "data", drawing), copy)
+        Dim app As New LanroLio.LanroLio()
+        app.OpenDoc6(copy, 3, 0, "", 0, 0)
+        theApp = app
+        initGlobalVars()
+        setNLSLanguage()
+        pmpInsert = New PMHInsert()
+        pmpReport = New PMHReport()
+        pmpReportExcel = New PMHReportExcel()
+        pmpAuto = New PMHAuto()
+        pmpDelete = New PMHDelete()
+        Return New ReportTool()
+    End Function
+End Module

@@ -526,7 +526,7 @@ ErrHandler:
                 lines.Add("[" & lpApplicationName & "]")
                 lines.Add(lpKeyName & "=" & lpString)
             End If
-            System.IO.File.WriteAllLines(lpFileName, lines, System.Text.Encoding.Default)
+            System.IO.File.WriteAllBytes(lpFileName, System.Text.Encoding.Default.GetBytes(String.Join(Environment.NewLine, lines) & Environment.NewLine))
             Return 1
         Catch
             Return 0

@@ -18,7 +18,7 @@ Module TestHost
     End Function
 
     ' Startet das Add-in hinter der Lizenzprüfung auf einer Kopie der Zeichnung aus tests/data.
-    Function Start(Optional drawing As String = "flags.drw") As ReportTool
+    Function Start(Optional drawing As String = "sample.drw") As ReportTool
         InstallHome()
         Dim copy = Path.Combine(Path.GetTempPath(), "tordator-" & Guid.NewGuid().ToString("N") & ".drw")
         File.Copy(Path.Combine(Here, "data", drawing), copy)
@@ -32,6 +32,36 @@ Module TestHost
         pmpReportExcel = New PMHReportExcel()
         pmpAuto = New PMHAuto()
         pmpDelete = New PMHDelete()
-        Return New ReportTool()
+        Dim tool As New ReportTool()
+        app.SetAddinCallbackInfo(0, tool, 1)
+        Return tool
     End Function
 End Module
+
+' Bedient modale Fenster (MsgBox, Dialoge), die ein Job öffnet, wie ein Benutzer: action darf das Fenster
+' vorher ausfüllen, danach wird es geschlossen. Seen hält die Titel der bedienten Fenster.
+Class DialogCloser
+    Implements IDisposable
+    Public ReadOnly Seen As New List(Of String)
+    Private WithEvents timer As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private ReadOnly action As Action(Of System.Windows.Forms.Form)
+
+    Sub New(Optional action As Action(Of System.Windows.Forms.Form) = Nothing)
+        Me.action = action
+        timer.Start()
+    End Sub
+
+    Private Sub timer_Tick(sender As Object, e As EventArgs) Handles timer.Tick
+        For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+            If f.Modal AndAlso f.Visible Then
+                Seen.Add(f.Text)
+                If action IsNot Nothing Then action(f)
+                If f.Visible Then f.Close()
+            End If
+        Next
+    End Sub
+
+    Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

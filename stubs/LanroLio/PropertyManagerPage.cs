@@ -23,6 +23,7 @@ namespace LanroLio
         public bool IsShown { get; private set; }
 
         public PropertyManagerPageControl GetControl(int id) => Controls.FirstOrDefault(c => c.Id == id);
+        public T GetControl<T>(int id) where T : PropertyManagerPageControl => Controls.OfType<T>().FirstOrDefault(c => c.Id == id);
         public List<PropertyManagerPageControl> GetControls(int id) => Controls.Where(c => c.Id == id).ToList();
 
         internal T Add<T>(T c, int id, string caption, int options, PropertyManagerPageGroup group) where T : PropertyManagerPageControl

@@ -1,10 +1,11 @@
 ' Jobs 1 and 2: register/unregister, load (settings, language, licence check), and the ini and registry functions.
 Public Class ConnectTests
-    Private Shared Function FindKey(root As Microsoft.Win32.RegistryKey, name As String) As Microsoft.Win32.RegistryKey
-        For Each n In root.GetSubKeyNames()
-            Dim k = root.OpenSubKey(n)
-            If n = name Then Return k
-            Dim found = FindKey(k, name)
+    ' Pfad des Schlüssels name unter root (ohne den Pfad im Test zu nennen), sonst Nothing.
+    Private Shared Function FindKey(root As Microsoft.Win32.RegistryKey, name As String, Optional path As String = "") As String
+        For Each n In root.OpenSubKey(path).GetSubKeyNames()
+            Dim p = If(path = "", n, path & "\" & n)
+            If n = name Then Return p
+            Dim found = FindKey(root, name, p)
             If found IsNot Nothing Then Return found
         Next
         Return Nothing
@@ -14,7 +15,9 @@ Public Class ConnectTests
     Public Sub RegisterWritesAndUnregisterRemovesTheAddinKeys()
         Dim name = "{" & GetType(ReportTool).GUID.ToString() & "}"
         ReportTool.RegisterFunction(GetType(ReportTool))
-        Dim key = FindKey(Microsoft.Win32.Registry.LocalMachine, name)
+        ' Mono schreibt die Registry erst nach drei Sekunden auf die Platte, wo der Test sie liest.
+        Threading.Thread.Sleep(3500)
+        Dim key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(FindKey(Microsoft.Win32.Registry.LocalMachine, name))
         Assert.Equal("TORDATOR 2010", key.GetValue("Title"))
         Assert.NotNull(FindKey(Microsoft.Win32.Registry.CurrentUser, name))
         ReportTool.UnregisterFunction(GetType(ReportTool))

@@ -205,7 +205,6 @@ Public Class FlagJobTests
     <Fact>
     Public Sub HideSwitchesTheFlagsOfOneTypeOffAndOn()
         Dim tool = TestHost.Start("flags.drw")
-        hideFlagsA = True : hideFlagsB = True : hideFlagsX = True
         tool.anCreate()
         Dim combo As PropertyManagerPageCombobox = Page(pmpInsert).GetControl(1)
         Place("D1@Skizze1@Teil", 0.06, 0.1)

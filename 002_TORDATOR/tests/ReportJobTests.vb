@@ -4,11 +4,10 @@ Public Class ReportJobTests
     Implements IDisposable
 
     ' Ids der Seite (PMHReport.initPage): 5 Allgemeintoleranz, 6 Excel, 7 Excel in der Zeichnung, 8 Word,
-    ' 10 Excel mit Deckblatt, 11 Excel ohne Deckblatt, 12 Q-DAS, 14 nur Q-DAS;
-    ' "Toleranzen berechnen" wird an seiner Beschriftung gefunden.
+    ' 10 Excel mit Deckblatt, 11 Excel ohne Deckblatt, 12 Q-DAS, 14 nur Q-DAS; "Toleranzen berechnen" an der Beschriftung.
     Private ReadOnly shown As String = Path.Combine(Path.GetTempPath(), "tordator-shown-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-    Private tool As ReportTool
+    Private ReadOnly tool As ReportTool
 
     Public Sub New()
         ' Das Add-in rechnet mit deutschen Zahlen (Dezimalkomma), wie beim Anwender.
@@ -27,25 +26,23 @@ Public Class ReportJobTests
     End Function
 
     ' Wie ein Klick des Anwenders: Haken setzen, dann meldet die Seite ihn dem Handler.
-    Private Shared Sub Click(pg As PropertyManagerPage2, id As Integer, Optional checked As Boolean = True)
-        Click(pg, pg.GetControl(id), checked)
-    End Sub
-
-    Private Shared Sub Click(pg As PropertyManagerPage2, box As PropertyManagerPageControl, checked As Boolean)
+    Private Shared Sub Click(pg As PropertyManagerPage2, box As PropertyManagerPageControl, Optional checked As Boolean = True)
         CType(box, PropertyManagerPageCheckbox).Checked = checked
         pg.Handler.OnCheckboxCheck(box.Id, checked)
     End Sub
 
-    ' anReport, Ausgaben und Toleranzen anklicken, OK. Gibt die Titel der bedienten Meldungen zurück.
-    Private Function Report(ParamArray ids() As Integer) As List(Of String)
+    ' anReport; die Ausgaben, Allgemeintoleranz und "Toleranzen berechnen" anklicken; prepare füllt offene Fenster
+    ' (frmQDAS); OK. Gibt die Titel der bedienten Meldungen zurück.
+    Private Function Report(ids() As Integer, Optional prepare As Action = Nothing) As List(Of String)
         tool.anReport()
         Dim pg = Page(pmpReport)
         Assert.True(pg.IsShown)
         For Each id In ids
-            Click(pg, id)
+            Click(pg, pg.GetControl(id))
         Next
-        Click(pg, 5)
-        Click(pg, pg.Controls.Single(Function(c) c.Caption = lstrCalcTol), True)
+        Click(pg, pg.GetControl(5))
+        Click(pg, pg.Controls.Single(Function(c) c.Caption = lstrCalcTol))
+        If prepare IsNot Nothing Then prepare()
         Using closer As New DialogCloser()
             pg.Close(True)
             Return closer.Seen
@@ -56,15 +53,155 @@ Public Class ReportJobTests
         Return Enumerable.Range(first, last - first + 1).Select(Function(r) String.Join("|", cols.Select(Function(c) ws.Cell(r, c).GetFormattedString()))).ToArray()
     End Function
 
+    ' Die Arbeitsmappe, die das Add-in in Excel offen und sichtbar lässt.
     Private Function ShownBook() As ClosedXML.Excel.XLWorkbook
         Return New ClosedXML.Excel.XLWorkbook(Directory.GetFiles(shown).Single())
     End Function
 
+    Private Shared ReadOnly Simple As String() = {"Δ1|12,5 -0,05 +0,1|12,45 - 12,6|12,45|12,6", "2|20|19,8 - 20,2|19,8|20,2",
+        "3|Ø 25 ±0,0125|24,9875 - 25,0125|24,9875|25,0125", "6||||", "||||"}
+    Private Shared ReadOnly Full As String() = {"Δ1|12,5 -0,05 +0,1|12,45 - 12,6|12,45|12,6|D1@Skizze1@Halter.Part|12,5|-0,05|0,1",
+        "2|20|19,8 - 20,2|19,8|20,2|D2@Skizze1@Halter.Part|20|-0,2|0,2",
+        "3|Ø 25 ±0,0125|24,9875 - 25,0125|24,9875|25,0125|D3@Skizze1@Halter.Part|25|-0,0125|0,0125",
+        "4|Kanten gebrochen||||#Kanten gebrochen||0|0", "5|┴S 0.05 A ||||#┴S 0.05 A ||0|0", "6|||||STANDALONE||0|0"}
+
     <Fact>
-    Public Sub ExcelSimpleListsDimensionFlagsWithTheirRanges()
-        Report(6)
+    Public Sub ExcelSimpleListsTheDimensionFlagsWithTheirRanges()
+        Report({6})
         Dim ws = ShownBook().Worksheet(1)
-        Assert.Equal({"Δ1|12,5 -0,05 +0,1|12,45 - 12,6|12,45|12,6", "2|20|19,8 - 20,2|19,8|20,2",
-                      "3|Ø 25 ±0,05|24,95 - 25,05|24,95|25,05", "6||||", "||||"}, Rows(ws, 4, 8, 1, 2, 3, 4, 5))
+        Assert.Equal(Simple, Rows(ws, 4, 8, 1, 2, 3, 4, 5))
+        Assert.EndsWith(Path.GetFileNameWithoutExtension(theApp.ActiveDoc.GetPathName()), ws.Cell(1, 3).GetString())
+    End Sub
+
+    <Fact>
+    Public Sub ExcelWithCoverListsEveryFlagOnTheCoverAndThePage()
+        Report({10})
+        Dim book = ShownBook()
+        Assert.Equal({"Deckblatt", "Seite 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
+        Dim cover = book.Worksheet("Deckblatt")
+        Assert.Equal("Halter|DIN ISO 2768-1 m", Rows(cover, 2, 2, 2, 4)(0))
+        Assert.Equal(Full, Rows(cover, 4, 9, 1, 2, 3, 4, 5, 6, 7, 8, 9))
+        Dim page1 = book.Worksheet("Seite 1")
+        Assert.Equal("Halter", page1.Cell(2, 2).GetString())
+        Assert.Equal(Rows(cover, 4, 10, 1, 2, 3, 4, 5, 6), Rows(page1, 4, 10, 1, 2, 3, 4, 5, 6))
+    End Sub
+
+    <Fact>
+    Public Sub ExcelWithoutCoverWritesEveryColumnOnThePage()
+        Report({11})
+        Dim ws = ShownBook().Worksheet(1)
+        Assert.Equal("Seite 1", ws.Name)
+        Assert.Equal(Full, Rows(ws, 4, 9, 1, 2, 3, 4, 5, 6, 7, 8, 9))
+        Assert.Equal("", ws.Cell(23, 1).GetString())
+    End Sub
+
+    <Fact>
+    Public Sub ExcelWithoutCoverStartsANewPageAfterEndOfPage()
+        prefExcel_Row = "4" ' vier Zeilen je Marke: Marken 1-5 auf Seite 1 (Zeilen 4-20), Marke 6 auf Seite 2
+        Report({11})
+        Dim book = ShownBook()
+        Assert.Equal({"Seite 1", "Seite 2"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
+        Assert.Equal({"Δ1", "2", "3", "4", "5"}, Rows(book.Worksheet(1), 4, 20, 1).Where(Function(r) r <> "").ToArray())
+        Assert.Equal({"6", "Halter"}, {book.Worksheet(2).Cell(4, 1).GetString(), book.Worksheet(2).Cell(2, 2).GetString()})
+    End Sub
+
+    <Fact>
+    Public Sub ExcelInTheDrawingAddsAReportSheetWithTheSavedPage()
+        Report({7})
+        Dim doc = theApp.ActiveDoc
+        Assert.Equal({"Blatt1", "Bericht Seite 1"}, CType(doc.GetSheetNames(), String()))
+        Dim ws = New ClosedXML.Excel.XLWorkbook(New MemoryStream(File.ReadAllBytes(Path.Combine(prefDataDir, "report_sheet_1.xls")))).Worksheet(1)
+        Assert.Equal(Simple.Take(3).ToArray(), Rows(ws, 4, 6, 1, 2, 3, 4, 5))
+        Assert.Equal("Halter", ws.Cell(2, 2).GetString())
+        doc.Save()
+        Dim saved = File.ReadAllLines(doc.GetPathName())
+        Dim at = Array.FindIndex(saved, Function(l) l.StartsWith("sheet name=""Bericht Seite 1"""))
+        Assert.Contains("report_sheet_1.xls", saved(at + 1))
+        Assert.Contains("bounds=0.01,0.287,0,0.2,0.01,0", saved(at + 1))
+    End Sub
+
+    <Fact>
+    Public Sub QdasFileHoldsTheKLinesOfEveryFlag()
+        Dim dir = Path.Combine(shown, "qdas")
+        Directory.CreateDirectory(dir)
+        Dim seen = Report({12, 14}, Sub()
+                                         Dim f = Windows.Forms.Application.OpenForms.OfType(Of frmQDAS)().Single()
+                                         f.txt_qdas_dir.Text = dir
+                                         f.txt_qdas_name.Text = "pruef"
+                                         f.btn_qdas_path.PerformClick()
+                                     End Sub)
+        Assert.Contains("TORDATOR", seen)
+        Dim k = File.ReadAllLines(Path.Combine(dir, "pruef.dfd"))
+        Assert.Equal("K0100 6", k(0))
+        For Each line In {"K2002/1 12,5 -0,05 +0,1", "K2003/1 12.45", "K2101/1 12.450", "K2110/1 12.450000", "K2111/1 12.600000",
+                          "K2112/1 -0.050", "K2113/1 +0.100", "K2101/2 19.800", "K2112/2 -0.200", "K2113/2 +0.200",
+                          "K2003/3 25±0.0125", "K2009/3 202", "K2101/3 24.9875", "K2110/3 24.987500", "K2111/3 25.012500",
+                          "K2112/3 -0.0125", "K2113/3 +0.0125",
+                          "K2002/4 Kanten gebrochen", "K2802/4 Kanten gebrochen", "K2802/6 ", "K2900/6"}
+            Assert.Contains(line, k)
+        Next
+        Assert.True(File.Exists(Path.Combine(dir, "1_D1@Skizze1@Halter.Part.bmp")))
+    End Sub
+
+    <Theory>
+    <InlineData("Lieferant", 0)>
+    <InlineData("Dorlerix", 1)>
+    Public Sub ExcelFormatReportFillsTheFunctionAndDimensionSheets(template As String, item As Integer)
+        prefReportFileType = "excel"
+        tool.anReport()
+        Dim pg = Page(pmpReportExcel)
+        CType(pg.GetControl(2), PropertyManagerPageCombobox).CurrentSelection = item
+        pg.Close(True)
+        Dim book = ShownBook()
+        Assert.Equal("Prüfbericht " & template, book.Worksheet(1).Cell(1, 1).GetString())
+        Assert.Equal({"Deckblatt", "Funktion 1", "Maße 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
+        Assert.Equal({"Δ1|12,5  -0,05 +0,1||", "|||"}, Rows(book.Worksheet(2), 35, 36, 1, 2, 11, 13))
+        Assert.Equal({"2|20||", "3|Ø 25 ± 0,0125|24,9875|25,0125", "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
+                     Rows(book.Worksheet(3), 35, 40, 1, 2, 11, 13))
+    End Sub
+
+    <Fact>
+    Public Sub GeneralToleranceComesFromIso2768ClassF()
+        theApp.ActiveDoc.CustomInfo2("", "TORDATOR_GenTol") = "DIN ISO 2768-1 f"
+        Report({6})
+        Assert.Equal("2|20|19,9 - 20,1|19,9|20,1", Rows(ShownBook().Worksheet(1), 5, 5, 1, 2, 3, 4, 5)(0))
+    End Sub
+
+    <Fact>
+    Public Sub GeneralToleranceComesFromTheUserTable()
+        File.WriteAllLines(Path.Combine(prefDataDir, "kunde.csv"), {"Gruppe;Werkzeug;0-10;10-50", "Kunde;;0,05;0,3"})
+        WritePrivateProfileString("General", "userTolTable", "kunde.csv", prefIniFile)
+        theLogFile.Close() ' Neustart: die Einstellungen werden neu gelesen, das Log neu angelegt
+        initGlobalVars()
+        theApp.ActiveDoc.CustomInfo2("", "TORDATOR_GenTol") = "Kunde"
+        Report({6})
+        Assert.Equal("2|20|19,7 - 20,3|19,7|20,3", Rows(ShownBook().Worksheet(1), 5, 5, 1, 2, 3, 4, 5)(0))
+    End Sub
+
+    <Fact>
+    Public Sub FlagWhoseDimensionIsGoneGivesAWarning()
+        Dim doc = theApp.ActiveDoc
+        doc.Extension.SelectByID2("D2@Skizze1@Halter.Part", "DIMENSION", 0, 0, 0, False, 0, Nothing, 0)
+        doc.EditDelete()
+        Report({6})
+        Dim warnings = Windows.Forms.Application.OpenForms.OfType(Of frmText)().Single()
+        Assert.Contains("Prüfmarke 2: keine Bemaßung gefunden.", warnings.Text1.Text)
+        warnings.Close()
+        Assert.Equal({"Δ1", "3", "6", ""}, Rows(ShownBook().Worksheet(1), 4, 7, 1))
+    End Sub
+
+    <Fact>
+    Public Sub NoOutputChosenShowsThePageAgain()
+        tool.anReport()
+        Dim pg = Page(pmpReport)
+        For Each box In pg.Controls.OfType(Of PropertyManagerPageCheckbox)().Where(Function(c) c.Checked).ToList()
+            Click(pg, box, False)
+        Next
+        Using closer As New DialogCloser()
+            pg.Close(True)
+            Assert.Equal({"TORDATOR"}, closer.Seen)
+        End Using
+        Assert.True(pg.IsShown)
+        Assert.Empty(Directory.GetFiles(shown))
     End Sub
 End Class

@@ -27,6 +27,9 @@ Module TestHost
         theApp = app
         initGlobalVars()
         setNLSLanguage()
+        hideFlagsA = True
+        hideFlagsB = True
+        hideFlagsX = True
         pmpInsert = New PMHInsert()
         pmpReport = New PMHReport()
         pmpReportExcel = New PMHReportExcel()

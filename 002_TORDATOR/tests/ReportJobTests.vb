@@ -74,6 +74,17 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
+    Public Sub WordReportFillsTheTemplateTableBesideTheDrawing()
+        Report({8})
+        Dim docFile = Path.ChangeExtension(theApp.ActiveDoc.GetPathName(), ".doc")
+        Using word = DocumentFormat.OpenXml.Packaging.WordprocessingDocument.Open(New MemoryStream(File.ReadAllBytes(docFile)), False)
+            Dim table = word.MainDocumentPart.Document.Body.Elements(Of DocumentFormat.OpenXml.Wordprocessing.Table)().First()
+            Dim cells = table.Elements(Of DocumentFormat.OpenXml.Wordprocessing.TableRow)().Skip(1).Select(Function(r) String.Join("|", r.Elements(Of DocumentFormat.OpenXml.Wordprocessing.TableCell)().Take(3).Select(Function(c) c.InnerText))).ToArray()
+            Assert.Equal({"Δ1|12,5 -0,05 +0,1|12,45 - 12,6", "2|20|19,8 - 20,2", "3|Ø 25 ±0,0125|24,9875 - 25,0125", "4|Kanten gebrochen|"}, cells.Take(4).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExcelWithCoverListsEveryFlagOnTheCoverAndThePage()
         Report({10})
         Dim book = ShownBook()

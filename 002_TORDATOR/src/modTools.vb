@@ -358,10 +358,10 @@ Partial Module modTools
         prefHideOnLFG = getString("General", "hideOnLFG", "Mass", prefIniFile)
 
         'Wenn noch kein Pfad eingetragen ist, dann vermutlich im Datenverzeichniss.
-        If Not prefTolTable.Contains("\") Then
+        If prefTolTable <> "" And Not prefTolTable.Contains("\") Then
             prefTolTable = prefDataDir & "\" & prefTolTable
         End If
-        If Not prefUserTolTable.Contains("\") Then
+        If prefUserTolTable <> "" And Not prefUserTolTable.Contains("\") Then
             prefUserTolTable = prefDataDir & "\" & prefUserTolTable
         End If
 

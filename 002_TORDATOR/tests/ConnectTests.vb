@@ -34,6 +34,8 @@ Public Class ConnectTests
         Assert.True(File.Exists(getFlagDefFile("Funktion", 0)))
         Assert.Contains(prefFlags, Function(f) f.name = "Mass" And f.used)
         Assert.Equal("word", prefReportFileType)
+        Assert.True(prefTolTable.EndsWith("DIN_ISO_16901.csv"))
+        Assert.Equal("", prefUserTolTable)
         Assert.Equal("Optionen...", lstrSettings)
         theLogFile.Close()
         Assert.Contains("prefDataDir", File.ReadAllText(prefLogFileName))

@@ -22,18 +22,6 @@ Public Class DialogJobTests
         Doc.Extension.SelectByID2(name, "DIMENSION", 0, 0, 0, False, 0, Nothing, 0)
     End Sub
 
-    ' Marken an D1, D2 und D3 wie ein Benutzer sie setzt (anCreate).
-    Private Shared Function StartWithFlags() As ReportTool
-        Dim tool = TestHost.Start("flags.drw")
-        tool.anCreate()
-        For Each d In {"D1@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil"}
-            SelectDim(d)
-            Doc.Extension.SelectByID2("", "", 0.06, 0.1, 0, False, 0, Nothing, 0)
-        Next
-        theApp.GetPage(pmpInsert).Close(True)
-        Return tool
-    End Function
-
     Private Shared Function Rows(list As frmFlagList) As String()
         Return list.tabflags.Items.Cast(Of System.Windows.Forms.ListViewItem)().Select(
             Function(i) String.Join(";", i.SubItems.Cast(Of System.Windows.Forms.ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
@@ -41,7 +29,7 @@ Public Class DialogJobTests
 
     <Fact>
     Public Sub FlagListShowsEveryFlagMarksAGoneDimensionAndKeepsItsPosition()
-        Dim tool = StartWithFlags()
+        Dim tool = TestHost.StartWithFlags("D1@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil")
         SelectDim("D2@Skizze1@Teil")
         Doc.EditDelete()
         WritePrivateProfileString("Dialog", "XPosFlagList", "40", prefIniFile)
@@ -76,7 +64,7 @@ Public Class DialogJobTests
 
     <Fact>
     Public Sub FlagListAttachesNothingWithoutASelectedDimension()
-        Dim tool = StartWithFlags()
+        Dim tool = TestHost.StartWithFlags("D1@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil")
         tool.anFlags()
         Dim list = System.Windows.Forms.Application.OpenForms.OfType(Of frmFlagList)().Last()
         Doc.ClearSelection2(True)

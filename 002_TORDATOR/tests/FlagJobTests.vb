@@ -11,23 +11,6 @@ Public Class FlagJobTests
         Return theApp.GetPage(handler)
     End Function
 
-    ' Wie ein Benutzer: erst das Maß wählen, dann in der Ansicht den Platz der Marke anklicken.
-    Private Shared Sub Place(dimName As String, x As Double, y As Double)
-        Doc.Extension.SelectByID2(dimName, "DIMENSION", 0, 0, 0, False, 0, Nothing, 0)
-        Doc.Extension.SelectByID2("", "", x, y, 0, False, 0, Nothing, 0)
-    End Sub
-
-    ' anCreate: je eine Marke "Funktion" an den Maßen, neben dem Maß in Ansicht1.
-    Private Shared Function StartWithFlags(ParamArray dims() As String) As ReportTool
-        Dim tool = TestHost.Start("flags.drw")
-        tool.anCreate()
-        For i = 0 To dims.Length - 1
-            Place(dims(i), 0.06 + 0.01 * i, 0.1)
-        Next
-        Page(pmpInsert).Close(True)
-        Return tool
-    End Function
-
     ' Speichert die Zeichnung und liest sie in einer neuen Sitzung des CAD-Systems.
     Private Shared Function Saved() As DrawingDoc
         Doc.Save()

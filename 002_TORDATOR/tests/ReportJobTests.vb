@@ -22,7 +22,7 @@ Public Class ReportJobTests
     End Sub
 
     Private Shared Function Page(handler As Object) As PropertyManagerPage2
-        Return theApp.Pages.Last(Function(p) p.Handler Is handler)
+        Return theApp.GetPage(handler)
     End Function
 
     ' Wie ein Klick des Anwenders: Haken setzen, dann meldet die Seite ihn dem Handler.

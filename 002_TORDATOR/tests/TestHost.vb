@@ -39,6 +39,23 @@ Module TestHost
         app.SetAddinCallbackInfo(0, tool, 1)
         Return tool
     End Function
+
+    ' anCreate auf flags.drw: je eine Marke "Funktion" an den Maßen, wie ein Benutzer erst das Maß wählt und dann in
+    ' Ansicht1 den Platz der Marke anklickt.
+    Function StartWithFlags(ParamArray dims() As String) As ReportTool
+        Dim tool = Start("flags.drw")
+        tool.anCreate()
+        For i = 0 To dims.Length - 1
+            Place(dims(i), 0.06 + 0.01 * i, 0.1)
+        Next
+        theApp.GetPage(pmpInsert).Close(True)
+        Return tool
+    End Function
+
+    Sub Place(dimName As String, x As Double, y As Double)
+        theApp.ActiveDoc.Extension.SelectByID2(dimName, "DIMENSION", 0, 0, 0, False, 0, Nothing, 0)
+        theApp.ActiveDoc.Extension.SelectByID2("", "", x, y, 0, False, 0, Nothing, 0)
+    End Sub
 End Module
 
 ' Bedient modale Fenster (MsgBox, Dialoge), die ein Job öffnet, wie ein Benutzer: action darf das Fenster

@@ -481,14 +481,36 @@ vberror:
         DelProp(theApp.ActiveDoc, sFrom)
     End Sub
 
-    ' Platz für Marke Id schaffen: alle Marken ab Id um eins nach oben, die höchste zuerst
+    ' Angezeigte Nummer der Marke sId: 6. Feld der Eigenschaft, "" bei älteren Marken ohne dieses Feld
+    Private Function getFlagPos(ByVal sId As String) As String
+        Dim parts() As String = Split(GetProp(theApp.ActiveDoc, sId), "|")
+        getFlagPos = ""
+        If UBound(parts) >= 5 Then getFlagPos = parts(5)
+    End Function
+
+    ' Angezeigte Nummer der Marke sId setzen (6. Feld der Eigenschaft und "pos" der Blöcke)
+    Private Sub setFlagPos(ByVal sId As String, ByVal sPos As String, ByRef lst As List(Of SketchBlockInstance))
+        Dim parts() As String = Split(GetProp(theApp.ActiveDoc, sId), "|")
+        parts(5) = sPos
+        SetProp(theApp.ActiveDoc, sId, Join(parts, "|"))
+        Dim oInst As SketchBlockInstance
+        For Each oInst In lst
+            If oInst.GetAttributeValue("count") = sId Then oInst.SetAttributeValue("pos", sPos)
+        Next
+    End Sub
+
+    ' Platz für Marke Id schaffen: alle Marken ab Id um eins nach oben, die höchste zuerst; ihre angezeigte
+    ' Nummer ebenso in der ersten Stufe ("3.1" wird "4.1")
     Sub makeGapAt(ByVal Id As String)
         On Error GoTo vberror
         trcMsg("makeGapAt(" & Id & ") begin")
         Dim lst As List(Of SketchBlockInstance) = getFlagInstances()
         Dim i As Short
+        Dim sPos As String
         For i = GetNextFlagID(theApp.ActiveDoc) - 1 To CShort(Id) Step -1
             moveFlag(CStr(i), CStr(i + 1), lst)
+            sPos = getFlagPos(CStr(i + 1))
+            If sPos <> "" Then setFlagPos(CStr(i + 1), increment(sPos, UBound(Split(sPos, ".")) + 1, 1), lst)
         Next
         trcMsg("makeGapAt() end")
         Exit Sub
@@ -497,17 +519,28 @@ vberror:
         trcMsg("makeGapAt() end")
     End Sub
 
-    ' Alle Marken lückenlos von 1 an neu nummerieren
+    ' Alle Marken lückenlos von 1 an neu nummerieren, ihre angezeigten Nummern ebenso; die Marken einer Gruppe
+    ' ("3.0", "3.1") behalten ihre gemeinsame erste Stufe und ihre Unternummern
     Sub reNumber()
         On Error GoTo vberror
         trcMsg("reNumber() begin")
         Dim lst As List(Of SketchBlockInstance) = getFlagInstances()
         Dim sNew As String = "0"
+        Dim sMain As String = "0"
+        Dim sPos, sGroup, sLastGroup As String
         Dim i As Short
+        sLastGroup = ""
         For i = 1 To GetNextFlagID(theApp.ActiveDoc) - 1
             If GetProp(theApp.ActiveDoc, CStr(i)) <> "" Then
                 sNew = increment(sNew, 1, 1)
                 If sNew <> CStr(i) Then moveFlag(CStr(i), sNew, lst)
+                sPos = getFlagPos(sNew)
+                If sPos <> "" Then
+                    sGroup = IIf(InStr(sPos, ".") > 0, Split(sPos, ".")(0), "")
+                    If sGroup = "" Or sGroup <> sLastGroup Then sMain = increment(sMain, 1, 1)
+                    sLastGroup = sGroup
+                    setFlagPos(sNew, sMain & Mid(sPos, Len(Split(sPos, ".")(0)) + 1), lst)
+                End If
             End If
         Next
         trcMsg("reNumber() end")

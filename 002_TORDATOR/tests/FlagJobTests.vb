@@ -69,16 +69,21 @@ Public Class FlagJobTests
         lb.SetSelectedItem(1, True)
         CType(pmpInsert, SWPublished.PropertyManagerPage2Handler2).OnListboxSelectionChanged(7, 1)
         Place("D4@Skizze1@Teil", 0.14, 0.1)
+        ' Die Seite schlägt die nächste Einfügung hinter der neuen Marke vor.
+        Place("D5@Skizze2@Teil", 0.27, 0.1)
+        Assert.Equal({"1", "2", "3", "4", "5"}, lb.Items)
         Page(pmpInsert).Close(True)
 
         Dim d = Saved()
         Dim r = Records(d)
-        Assert.Equal({1, 2, 3, 4}, r.Keys)
-        Assert.Equal({"D1@Skizze1@Teil", "D4@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil"}, r.Values.Select(AddressOf DimOf))
-        Assert.Equal("1,2,3,4", Counts(d))
-        ' Jeder Block gehört weiter zu seinem Maß: der neue an 2, der alte zweite an 3.
+        Assert.Equal({1, 2, 3, 4, 5}, r.Keys)
+        Assert.Equal({"D1@Skizze1@Teil", "D4@Skizze1@Teil", "D5@Skizze2@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil"}, r.Values.Select(AddressOf DimOf))
+        Assert.Equal({"1", "2", "3", "4", "5"}, r.Values.Select(Function(v) v.Split("|"c)(5)))
+        Assert.Equal("1,2,3,4,5", Counts(d))
+        Assert.Equal({"1", "2", "3", "4", "5"}, Flags(d).Select(Function(i) i.GetAttributeValue("pos")))
+        ' Jeder Block gehört weiter zu seinem Maß: der neue an 2, der alte zweite an 4.
         Assert.Equal(0.04, Flags(d)(1).InstancePosition.ArrayData(0), 6)
-        Assert.Equal(-0.03, Flags(d)(2).InstancePosition.ArrayData(0), 6)
+        Assert.Equal(-0.03, Flags(d)(3).InstancePosition.ArrayData(0), 6)
     End Sub
 
     <Fact>
@@ -93,8 +98,8 @@ Public Class FlagJobTests
         Assert.Equal("2", Counts(d))
     End Sub
 
-    <Fact>
-    Public Sub DeleteOfAGroupRemovesEveryFlagOfTheGroup()
+    ' anCreate auf flags.drw: Marke 1 an D1, die Gruppe 2.0, 2.1 an D2 und D3, Marke 3 an D4.
+    Private Shared Function StartWithGroup() As ReportTool
         Dim tool = TestHost.Start("flags.drw")
         tool.anCreate()
         Dim handler As SWPublished.PropertyManagerPage2Handler2 = pmpInsert
@@ -109,7 +114,12 @@ Public Class FlagJobTests
         Place("D4@Skizze1@Teil", 0.09, 0.1)
         Page(pmpInsert).Close(True)
         Assert.Equal({"1", "2.0", "2.1", "3"}, Flags(Doc).Select(Function(i) i.GetAttributeValue("pos")))
+        Return tool
+    End Function
 
+    <Fact>
+    Public Sub DeleteOfAGroupRemovesEveryFlagOfTheGroup()
+        Dim tool = StartWithGroup()
         tool.anDelete()
         CType(Page(pmpDelete).GetControl(ePageIds.ID_FLAGDEL_CB_GRP), PropertyManagerPageCheckbox).Checked = True
         Flags(Doc)(1).Select(False)
@@ -120,17 +130,19 @@ Public Class FlagJobTests
     End Sub
 
     <Fact>
-    Public Sub EnumAfterADeletionClosesTheGap()
-        Dim tool = StartWithFlags("D1@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil", "D4@Skizze1@Teil")
+    Public Sub EnumAfterADeletionClosesTheGapAndRenumbersTheShownNumbers()
+        Dim tool = StartWithGroup()
         tool.anDelete()
-        Flags(Doc)(1).Select(False)
+        Flags(Doc)(0).Select(False)
         Page(pmpDelete).Close(True)
         tool.anEnum()
         Dim d = Saved()
         Dim r = Records(d)
         Assert.Equal({1, 2, 3}, r.Keys)
-        Assert.Equal({"D1@Skizze1@Teil", "D3@Skizze1@Teil", "D4@Skizze1@Teil"}, r.Values.Select(AddressOf DimOf))
+        Assert.Equal({"D2@Skizze1@Teil", "D3@Skizze1@Teil", "D4@Skizze1@Teil"}, r.Values.Select(AddressOf DimOf))
+        Assert.Equal({"1.0", "1.1", "2"}, r.Values.Select(Function(v) v.Split("|"c)(5)))
         Assert.Equal("1,2,3", Counts(d))
+        Assert.Equal({"1.0", "1.1", "2"}, Flags(d).Select(Function(i) i.GetAttributeValue("pos")))
         ' Der Block von D3 hat die Nummer 2 bekommen.
         Assert.Equal(-0.02, Flags(d)(1).InstancePosition.ArrayData(0), 6)
     End Sub

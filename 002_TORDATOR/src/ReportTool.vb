@@ -555,14 +555,13 @@ err:
         Dim yTmp As Double
         Dim angleTmp As Double
         Dim countTmp As String
-        Dim posTmp As String
         Dim propertyTmp As String
 
         sketchBlockDefs = theApp.ActiveDoc.SketchManager.GetSketchBlockDefinitions
         If IsNothing(sketchBlockDefs) Then Exit Sub
         For i = 0 To UBound(sketchBlockDefs)
             block = sketchBlockDefs(i)
-            If LCase(Right(block.FileName, Len(oldBlockName & ".sldblk"))) = LCase(oldBlockName & ".sldblk") Then
+            If LCase(Mid(block.FileName, InStrRev(block.FileName, "\") + 1)) = LCase(oldBlockName & ".sldblk") Then
                 'Alte Blöcke alle löschen.
                 objTmp = block.GetInstances
                 If IsNothing(objTmp) Then Exit Sub
@@ -572,7 +571,6 @@ err:
                     y = oInstance.InstancePosition.ArrayData(1)
                     angle = oInstance.Angle
                     countTmp = oInstance.GetAttributeValue("count")
-                    posTmp = oInstance.GetAttributeValue("pos")
                     objPoint = block.GetNotes
                     oNote = objPoint(0)
                     objPos = oNote.GetAnnotation().GetPosition
@@ -582,7 +580,7 @@ err:
                     theApp.ActiveDoc.ClearSelection2(True)
                     oInstance.Select(True, Nothing)
                     theApp.ActiveDoc.DeleteSelection(False)
-                    copyDiagFlag(newBlockName, x, y, angle, countTmp, posTmp, xTmp, yTmp, angleTmp)
+                    copyDiagFlag(newBlockName, x, y, angle, countTmp, countTmp, xTmp, yTmp, angleTmp)
                     propertyTmp = GetProp(theApp.ActiveDoc, countTmp)
                     Call setProp(theApp.ActiveDoc, countTmp, propertyTmp & "|" & countTmp)
                 Next k

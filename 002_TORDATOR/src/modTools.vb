@@ -378,6 +378,8 @@ Partial Module modTools
         trcMsg("prefRVLS:        " & prefRVLS)
         trcMsg("prefSWXSerial:   " & If(prefSWXSerial = "", "", "***"))
 
+        ' Die Typnamen der Sprache (prefstrLabelType_*) werden unten verglichen
+        setNLSLanguage()
         prefFlagA = readFlagType("A")
         If Trim(prefFlagA.oldBlockName) = "" And prefFlagA.name = prefstrLabelType_Funktion Then
             prefFlagA.oldBlockName = prefstrLabelType_Funktion

@@ -225,20 +225,30 @@ Public Class FlagJobTests
     End Sub
 
     <Fact>
-    Public Sub UpdateBlocksPutsTheCurrentBlockAtTheOldPlace()
-        Dim tool = TestHost.Start("oldflags.drw")
+    Public Sub UpdateBlocksPutsTheCurrentBlockOfEachTypeAtTheOldPlaceAndLeavesCurrentFlags()
+        Dim tool = TestHost.Start("oldblocks.drw")
         Using closer As New DialogCloser(Sub(box) box.DialogResult = System.Windows.Forms.DialogResult.Yes)
             tool.anUpdateBlocks()
             Assert.NotEmpty(closer.Seen)
         End Using
         Dim d = Saved()
         Dim f = Flags(d)
-        Assert.Equal("1,2", Counts(d))
-        Assert.All(f, Sub(i) Assert.Equal("inretoblock_funktion", i.Definition.GetFeature().Name))
-        Assert.Equal({"1.0", "1.1"}, f.Select(Function(i) i.GetAttributeValue("pos")))
+        Assert.Equal("1,2,3", Counts(d))
+        Assert.Equal({"inretoblock_funktion", "inretoblock_mass", "inretoblock_funktion"}, f.Select(Function(i) i.Definition.GetFeature().Name))
+        Assert.Equal({"1", "2", "3"}, f.Select(Function(i) i.GetAttributeValue("pos")))
         Assert.Equal({-0.03, 0.04}, f(0).InstancePosition.ArrayData.Take(2))
         Assert.Equal(0.3, f(0).Angle, 6)
-        Assert.StartsWith("Funktion|D1@Skizze1@Teil|A||Ansicht1", Records(d)(1))
+        Assert.Equal({0.03, 0.04}, f(1).InstancePosition.ArrayData.Take(2))
+        Assert.Equal({-0.02, -0.04}, f(2).InstancePosition.ArrayData.Take(2))
+        Assert.Equal({"Funktion|D1@Skizze1@Teil|A||Ansicht1|1", "Mass|D2@Skizze1@Teil|A||Ansicht1|2", "Funktion|D3@Skizze1@Teil|A||Ansicht1|3"}, Records(d).Values)
+
+        ' Ein zweiter Lauf ändert nichts.
+        Dim before = File.ReadAllText(Doc.GetPathName())
+        Using closer As New DialogCloser(Sub(box) box.DialogResult = System.Windows.Forms.DialogResult.Yes)
+            tool.anUpdateBlocks()
+        End Using
+        Saved()
+        Assert.Equal(before, File.ReadAllText(Doc.GetPathName()))
     End Sub
 
     <Fact>

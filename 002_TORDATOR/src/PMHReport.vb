@@ -601,23 +601,23 @@ errorHandler:   '****************************************
                     Try
 
                         ' The K2009 code follows the symbol in the dimension text: "Ø" gives 202,
-                        ' "R" gives 203, "°" gives 201, and anything else 200. "R" is tested
-                        ' before "°", so a text containing both gets 203.
+                        ' "R" gives 203, "º" (as createReportData writes it) gives 201, and anything
+                        ' else 200. "R" is tested before "º", so a text containing both gets 203.
                         If valueTable(i, 2).Contains("Ø") Then
                             any_round = Replace(valueTable(i, 2), "Ø", " ")
                             round_symbol = "202" 'bohrung
                         Else
-                            If valueTable(i, 2).Contains("°") Or valueTable(i, 2).Contains("R") Then
+                            If valueTable(i, 2).Contains("º") Or valueTable(i, 2).Contains("R") Then
 
                                 ' For radius and angle texts, K2003 is the dimension text with its
-                                ' symbol and spaces removed: "R 5" becomes "5" and "30°" becomes
+                                ' symbol and spaces removed: "R 5" becomes "5" and "30º" becomes
                                 ' "30". For other texts, column 4 is used.
                                 any_round = Trim(valueTable(i, 2))
                                 If valueTable(i, 2).Contains("R") Then
                                     any_round = Replace(any_round, "R", " ")
                                     round_symbol = "203"
                                 Else
-                                    any_round = Replace(any_round, "°", " ")
+                                    any_round = Replace(any_round, "º", " ")
                                     round_symbol = "201"
                                 End If
                             Else
@@ -633,7 +633,7 @@ errorHandler:   '****************************************
                     End Try
 
                     pm_DIMTEXT = valueTable(i, 2)
-                    help_upper = valueTable(i, 4)
+                    help_upper = valueTable(i, 8)
                     help_lower = valueTable(i, 4)
                     pm_DIMTOLCALCU = valueTable(i, 5)
                     pm_DIMTOLL = valueTable(i, 6)
@@ -656,7 +656,7 @@ errorHandler:   '****************************************
                     objWriter.WriteLine("K2009/" & i & " " & round_symbol)
                     objWriter.WriteLine("K2091/" & i & " " & 2)
 
-                    'Hochwert
+                    'Nennmaß
                     If help_upper.Contains(",") = False And help_upper <> String.Empty And help_upper <> "0" Then
                         ' A whole number gets a trailing comma so the padding below gives it three
                         ' decimals: "12" becomes "12,", then "12,000", written as "12.000". An
@@ -676,11 +676,11 @@ errorHandler:   '****************************************
                                 test(1) = Math.Round(CDbl(test(1)), 3)
                                 help_upper = test(0) & "," & test(1)
                             Else
-                                help_upper = valueTable(i, 4)
+                                help_upper = valueTable(i, 8)
                             End If
                         End If
                     Else
-                        help_upper = valueTable(i, 4)
+                        help_upper = valueTable(i, 8)
                     End If
                     objWriter.WriteLine("K2101/" & i & " " & Replace(help_upper, ",", "."))
 

@@ -82,6 +82,8 @@ Public Class ReportJobTests
             Dim cells = table.Elements(Of DocumentFormat.OpenXml.Wordprocessing.TableRow)().Skip(1).Select(Function(r) String.Join("|", r.Elements(Of DocumentFormat.OpenXml.Wordprocessing.TableCell)().Take(3).Select(Function(c) c.InnerText))).ToArray()
             Assert.Equal({"Δ1|12,5 -0,05 +0,1|12,45 - 12,6", "2|20|19,8 - 20,2", "3|Ø 25 ±0,0125|24,9875 - 25,0125", "4|Kanten gebrochen|"}, cells.Take(4).ToArray())
         End Using
+        ' Die Vorlagen stehen nach Namen in der Liste, die erste gibt den Bericht.
+        Assert.Equal({"empb", "lfg"}, CType(Page(pmpReport).GetControl(9), PropertyManagerPageCombobox).Items)
     End Sub
 
     <Fact>
@@ -135,6 +137,10 @@ Public Class ReportJobTests
     Public Sub QdasFileHoldsTheKLinesOfEveryFlag()
         Dim dir = Path.Combine(shown, "qdas")
         Directory.CreateDirectory(dir)
+        ' Marke 7 auf dem Winkelmaß.
+        tool.anCreate()
+        Place("D4@Skizze1@Halter.Part", 0.16, 0.22)
+        Page(pmpInsert).Close(True)
         Dim seen = Report({12, 14}, Sub()
                                          Dim f = Windows.Forms.Application.OpenForms.OfType(Of frmQDAS)().Single()
                                          f.txt_qdas_dir.Text = dir
@@ -143,15 +149,17 @@ Public Class ReportJobTests
                                      End Sub)
         Assert.Contains("TORDATOR", seen)
         Dim k = File.ReadAllLines(Path.Combine(dir, "pruef.dfd"))
-        Assert.Equal("K0100 6", k(0))
-        For Each line In {"K2002/1 12,5 -0,05 +0,1", "K2003/1 12.45", "K2101/1 12.450", "K2110/1 12.450000", "K2111/1 12.600000",
-                          "K2112/1 -0.050", "K2113/1 +0.100", "K2101/2 19.800", "K2112/2 -0.200", "K2113/2 +0.200",
-                          "K2003/3 25±0.0125", "K2009/3 202", "K2101/3 24.9875", "K2110/3 24.987500", "K2111/3 25.012500",
+        Assert.Equal("K0100 7", k(0))
+        For Each line In {"K2002/1 12,5 -0,05 +0,1", "K2003/1 12.45", "K2101/1 12.500", "K2110/1 12.450000", "K2111/1 12.600000",
+                          "K2112/1 -0.050", "K2113/1 +0.100", "K2101/2 20.000", "K2112/2 -0.200", "K2113/2 +0.200",
+                          "K2003/3 25±0.0125", "K2009/3 202", "K2101/3 25.000", "K2110/3 24.987500", "K2111/3 25.012500",
                           "K2112/3 -0.0125", "K2113/3 +0.0125",
-                          "K2002/4 Kanten gebrochen", "K2802/4 Kanten gebrochen", "K2802/6 ", "K2900/6"}
+                          "K2002/4 Kanten gebrochen", "K2802/4 Kanten gebrochen", "K2243/4 4_Kanten gebrochen.bmp", "K2802/6 ", "K2900/6",
+                          "K2003/7 30", "K2009/7 201"}
             Assert.Contains(line, k)
         Next
         Assert.True(File.Exists(Path.Combine(dir, "1_D1@Skizze1@Halter.Part.bmp")))
+        Assert.True(File.Exists(Path.Combine(dir, "4_Kanten gebrochen.bmp")))
     End Sub
 
     <Theory>

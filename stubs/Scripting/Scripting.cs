@@ -21,11 +21,12 @@ namespace Scripting
             new TextStream(new StreamReader(FileName, System.Text.Encoding.Default));
     }
 
+    // Lists a folder's files by name, as the runtime does.
     public class Folder
     {
         private readonly string path;
         internal Folder(string path) { this.path = path; }
-        public Files Files => new Files(Directory.GetFiles(path).Select(f => new File(f)).ToArray());
+        public Files Files => new Files(Directory.GetFiles(path).OrderBy(f => f, System.StringComparer.OrdinalIgnoreCase).Select(f => new File(f)).ToArray());
     }
 
     public class Files : IEnumerable

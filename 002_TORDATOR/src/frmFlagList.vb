@@ -385,7 +385,7 @@ seAbbruch:
         If UBound(propText) >= 5 Then strPos = propText(5) Else strPos = ""
         trcMsg("Pos: " & strPos)
 
-        If Microsoft.VisualBasic.Right(strDimension, Len(".Part")) = ".Part" Then
+        If Microsoft.VisualBasic.Right(swDimension.FullName, Len(".Part")) = ".Part" Then
             strDimension = swDisplayDimension.GetDimension.FullName
         End If
 

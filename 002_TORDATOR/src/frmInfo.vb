@@ -16,10 +16,11 @@ Friend Class frmInfo
         Me.Close()
     End Sub
     ''' <summary>
-    ''' Switching to another window closes the box instead of leaving it behind.
+    ''' Switching to another window closes the box instead of leaving it behind. A box that is no
+    ''' longer shown is not closed again (its handle is destroyed after closing, which raises LostFocus).
     ''' </summary>
     Private Sub frmInfo_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.LostFocus
-        Me.Close()
+        If Me.Visible Then Me.Close()
     End Sub
     Private Sub Image1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Image1.Click
         Me.Close()

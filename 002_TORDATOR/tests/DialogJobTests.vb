@@ -63,6 +63,18 @@ Public Class DialogJobTests
     End Sub
 
     <Fact>
+    Public Sub FlagListAttachesADimensionOfASecondModelByItsFullName()
+        Dim tool = TestHost.Start("report.drw")
+        tool.anFlags()
+        Dim list = System.Windows.Forms.Application.OpenForms.OfType(Of frmFlagList)().Last()
+        SelectDim("D5@Skizze1@Buchse.Part")
+        list.tabflags.FocusedItem = list.tabflags.Items(0)
+        list.MarkeAnSelektierterBemassungHängenToolStripMenuItem.PerformClick()
+        Assert.Equal("Funktion|D5@Skizze1@Buchse.Part|A||Ansicht2|1", GetProp(Doc, "1"))
+        list.Close()
+    End Sub
+
+    <Fact>
     Public Sub FlagListAttachesNothingWithoutASelectedDimension()
         Dim tool = TestHost.StartWithFlags("D1@Skizze1@Teil", "D2@Skizze1@Teil", "D3@Skizze1@Teil")
         tool.anFlags()
@@ -177,10 +189,10 @@ Public Class DialogJobTests
         Dim texts As New List(Of String)
         Using New DialogCloser(Sub(f)
                                    If TypeOf f Is frmInfo Then
-                                       ' Mono ruft LostFocus auch im Dispose des Fensters; Schließen dort liefe endlos.
                                        texts.Add(DirectCast(f, frmInfo).lblTordatorMajorVersion.Text & " " & DirectCast(f, frmInfo).version.Text)
-                                       f.Enabled = False
-                                       f.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                                       ' Ein Klick in das Fenster schließt es.
+                                       f.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                       Assert.False(f.Visible)
                                    End If
                                    If TypeOf f Is frm_mail_support Then texts.Add(DirectCast(f, frm_mail_support).lbl_Mail_Text.Text)
                                End Sub)

@@ -789,10 +789,10 @@ errorHandler:   '****************************************
                     objWriter.WriteLine("K2113/" & i & " " & Replace(pm_DIMTOLU, ",", "."))
 
 
-                    ' K2120 and K2121 are 0 for radius texts and for texts containing "45°", and 1
-                    ' otherwise.
+                    ' K2120 and K2121 are 0 for radius texts and for texts containing "45º" (as
+                    ' createReportData writes the degree), and 1 otherwise.
                     If Not valueTable(i, 2) Is Nothing Then
-                        If valueTable(i, 2).Contains("R") Or valueTable(i, 2).Contains("45°") Then
+                        If valueTable(i, 2).Contains("R") Or valueTable(i, 2).Contains("45º") Then
                             objWriter.WriteLine("K2120/" & i & " 0")
                             objWriter.WriteLine("K2121/" & i & " 0")
                         Else

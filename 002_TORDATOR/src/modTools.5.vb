@@ -284,10 +284,11 @@ Partial Module modTools
                                         Call swComp.Select(True, swSelectData)
                                     End If
                                     ' The file name is pos_dimension.bmp (a text flag's text without its
-                                    ' leading "#", as createReportData names it) at 400 by 400 pixels in
-                                    ' the export folder. pref_QDAS_Dir must not end with a
-                                    ' backslash, because one is added here.
-                                    Call oDoc.SaveBMP(pref_QDAS_Dir & "\" & swFlag.sPos & "_" & If(Left(tStr, 1) = "#", Mid(tStr, 2), tStr) & ".bmp", 400, 400)
+                                    ' leading "#", and nothing after "_" for a STANDALONE flag, as
+                                    ' createReportData names it) at 400 by 400 pixels in the export
+                                    ' folder. pref_QDAS_Dir must not end with a backslash, because one
+                                    ' is added here.
+                                    Call oDoc.SaveBMP(pref_QDAS_Dir & "\" & swFlag.sPos & "_" & If(Left(tStr, 1) = "#", Mid(tStr, 2), If(tStr = "STANDALONE", "", tStr)) & ".bmp", 400, 400)
                                 End If
                             Catch ex As Exception
                                 trcMsg("      Fehler:" & ex.Message)

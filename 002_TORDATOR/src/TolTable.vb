@@ -44,6 +44,7 @@ Imports VB = Microsoft.VisualBasic
 		Exit Sub
 L0: 
 		errMsg(VB.Err, "modTools", "readTolTable")
+		If tsUserTol IsNot Nothing Then tsUserTol.Close()
 		trcMsg("readTolTable() end")
 	End Sub
 	
@@ -140,7 +141,7 @@ L0:
 	End Function
 	
 	''' <summary>
-	''' Returns -1 when the group, tool or size is not in the table.
+	''' Returns -1 when the group, tool or size is not in the table, or its cell is empty.
 	''' </summary>
 	Public Function getTol(ByRef group As String, ByRef tool As String, ByRef nennmass As Double) As Double
 		
@@ -148,7 +149,7 @@ L0:
 		
 		' Check if reqested col or row is available in table
 		' If not exit
-		If getRow(group, tool) = -1 Or getCol(nennmass) = -1 Then
+		If getRow(group, tool) = -1 OrElse getCol(nennmass) = -1 OrElse usrTol(getRow(group, tool), getCol(nennmass)) = "" Then
 			Exit Function
 		End If
 		

@@ -40,7 +40,7 @@ Public Class ToleranceTableStore
             Return DIN20457TolTab.getTol(din, tool, size)
         ElseIf din.StartsWith("DIN ISO 16901") And (table = "genTol" Or table = "diaTol") Then
             Return DIN16901TolTab.getTol(din, tool, size)
-        ElseIf din.StartsWith("DIN ISO 16742") Then
+        ElseIf din.StartsWith("DIN ISO 16742") And Not (table = "genTol" Or table = "diaTol") Then
             Return DIN16742TolTab.getTol(din, tool, size)
         ElseIf din.StartsWith("DIN ISO 16742") And table = "genTol" Then
             Return DIN16742LTolTab.getTol(din, tool, size)
@@ -275,8 +275,8 @@ Public Class ToleranceTableStore
         degTol(2, 3) = 0.25
         degTol(3, 3) = 0.5
         degTol(0, 4) = 0.0833333
-        degTol(1, 4) = 0.1666666
-        degTol(2, 4) = 0.25
+        degTol(1, 4) = 0.0833333
+        degTol(2, 4) = 0.1666666
         degTol(3, 4) = 0.3333333
 
         'rauhigkeiten

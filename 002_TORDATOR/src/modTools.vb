@@ -322,9 +322,8 @@ Partial Module modTools
         theLogFile = Nothing
         ' A log name of "error" turns logging off, and theLogFile stays Nothing.
         If (prefLogFileName <> "error") Then
-            ' Resume Next stays in force for the rest of this procedure. A failed open leaves
-            ' theLogFile as Nothing, the AutoFlush line is skipped, and Err.Number reports the
-            ' failure. Later errors in this Sub are skipped silently too.
+            ' Resume Next covers only the opening of the log. A failed open leaves theLogFile as
+            ' Nothing, the AutoFlush line is skipped, and Err.Number reports the failure.
             On Error Resume Next
             ' FileMode.Create truncates any log from an earlier start.
             theLogFile = New System.IO.StreamWriter(New System.IO.FileStream(prefLogFileName, System.IO.FileMode.Create))
@@ -345,6 +344,7 @@ Partial Module modTools
                           , "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             End If
+            On Error GoTo 0
         End If
 
 
@@ -465,7 +465,7 @@ Partial Module modTools
         degTol(0, 1) = 1 / 2 : degTol(1, 1) = 1 / 2 : degTol(2, 1) = 1 : degTol(3, 1) = 2
         degTol(0, 2) = 0.3333333 : degTol(1, 2) = 0.3333333 : degTol(2, 2) = 1 / 2 : degTol(3, 2) = 1
         degTol(0, 3) = 0.1666666 : degTol(1, 3) = 0.1666666 : degTol(2, 3) = 1 / 4 : degTol(3, 3) = 1 / 2
-        degTol(0, 4) = 0.0833333 : degTol(1, 4) = 0.1666666 : degTol(2, 4) = 1 / 4 : degTol(3, 4) = 0.3333333
+        degTol(0, 4) = 0.0833333 : degTol(1, 4) = 0.0833333 : degTol(2, 4) = 0.1666666 : degTol(3, 4) = 0.3333333
 
 
         'Rundungstoleranzen.

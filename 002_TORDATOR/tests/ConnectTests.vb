@@ -78,4 +78,18 @@ Public Class ConnectTests
         Assert.True(GetKeyValue(&H80000001, "Software\TORDATOR-Test", "v", value))
         Assert.Equal("42", value)
     End Sub
+
+    <Fact>
+    Public Sub ToleranceTablesGiveTheIsoAnglesAndNoValueForAnEmptyCell()
+        TestHost.Start()
+        ' ISO 2768-1, kürzerer Schenkel über 400 mm: m 0°5', c 0°10'.
+        Assert.Equal(5 / 60, getGenTolFactor(500, 1, "degTol", "DIN ISO 2768-1 m", ""), 6)
+        Assert.Equal(10 / 60, getGenTolFactor(500, 2, "degTol", "DIN ISO 2768-1 c", ""), 6)
+        Dim csv = Path.Combine(prefDataDir, "leer.csv")
+        File.WriteAllLines(csv, {"Gruppe;Werkzeug;0-10;10-50", "Kunde;;;1"})
+        Dim table As New TolTable()
+        table.readTolTable(csv)
+        Assert.Equal(-1, table.getTol("Kunde", "", 5))
+        Assert.Equal(1, table.getTol("Kunde", "", 20))
+    End Sub
 End Class

@@ -27,8 +27,8 @@ Partial Module modTools
             getMinEdge = 0.025
             Exit Function
         End If
-        trcMsg("AttachedTypes: " & vEntityTypeArray(0) & ", " & vEntityTypeArray(1))
         Try
+            trcMsg("AttachedTypes: " & vEntityTypeArray(0) & ", " & vEntityTypeArray(1))
             ' Type 1 is read as an Edge. Indices 0-2 and 3-5 of its curve params are used as the
             ' two end points.
             If vEntityTypeArray(0) = 1 Then

@@ -186,7 +186,7 @@ Partial Module modTools
         For Each ownprop In proplist
             Dim oProp() As String = Split(ownprop, "_")
             If Left(ownprop, 5) = "FLAG_" Then
-                If from = -1 Or CShort(oProp(1)) >= from Then
+                If from = -1 OrElse (IsNumeric(oProp(1)) AndAlso CShort(oProp(1)) >= from) Then
                     oDoc.DeleteCustomInfo2("", ownprop)
                 End If
             End If

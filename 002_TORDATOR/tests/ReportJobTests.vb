@@ -229,4 +229,13 @@ Public Class ReportJobTests
         Assert.True(pg.IsShown)
         Assert.Empty(Directory.GetFiles(shown))
     End Sub
+
+    <Fact>
+    Public Sub AngleWithOneAttachedEdgeTakesTheDefaultLeg()
+        Dim drw = Path.Combine(Path.GetTempPath(), "tordator-" & Guid.NewGuid().ToString("N") & ".drw")
+        File.WriteAllLines(drw, {"sheet name=Blatt1", "view name=Ansicht1 x=0.15 y=0.15 model=Halter",
+                                 "dim name=D1@Skizze1@Halter.Part value=0.5 type=angular x=0.15 y=0.2 ents=edge:0,0,0,0.03,0.04,0"})
+        Dim d As DrawingDoc = theApp.OpenDoc6(drw, 3, 0, "", 0, 0)
+        Assert.Equal(0.025, getMinEdge(d.GetFirstView().GetNextView().GetFirstDisplayDimension5()))
+    End Sub
 End Class

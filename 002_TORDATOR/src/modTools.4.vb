@@ -147,7 +147,7 @@ Partial Module modTools
                 n = swNotes(0)
 
 
-                Dim pos2 As Object
+                Dim pos2 As Object, pos3 As Object
 
                 ' The first note's position is saved so the definition can be restored after
                 ' insertion, leaving the next insert unrotated.
@@ -160,6 +160,7 @@ Partial Module modTools
                 ' The second note is handled only when the definition holds exactly two notes.
                 If flagDef.GetNoteCount = 2 Then
                     n2 = swNotes(1)
+                    pos3 = n2.GetAnnotation.GetPosition
                     n2.Angle = na
                     n2.GetAnnotation.SetPosition(nx, ny, 0)
                 End If
@@ -177,7 +178,7 @@ Partial Module modTools
 
                 If flagDef.GetNoteCount = 2 Then
                     flagDef.GetNotes(1).angle = 0.0#
-                    flagDef.GetNotes(1).GetAnnotation.SetPosition(pos2(0), pos2(1), 0.0#)
+                    flagDef.GetNotes(1).GetAnnotation.SetPosition(pos3(0), pos3(1), 0.0#)
                 End If
 
                 swSketchblock.SetLeader(0, 10)

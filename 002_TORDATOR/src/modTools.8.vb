@@ -351,13 +351,13 @@ vberror:
     End Class
     Sub update_exists()
         Dim wc As New System.Net.WebClient
-        Dim sr As StreamReader
+        Dim sr As StringReader
         Dim update_version As String = ""
         Dim decision As DialogResult
         Try
             update_version = wc.DownloadString("http://updates.example/update/version.txt")
 
-            sr = New StreamReader("version_2010.txt")
+            sr = New StringReader(update_version)
 
             update_version = sr.ReadLine
             'converting String or object to different types like Double
@@ -365,7 +365,7 @@ vberror:
             If CType(update_version, Double) > modNLS.curr_version Then
                 decision = MessageBox.Show("Update Version: " & update_version, "TORDATOR", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
 
-                If decision = DialogResult.OK Then
+                If decision = DialogResult.Yes Then
                     System.Diagnostics.Process.Start("http://")
                 End If
             End If

@@ -136,7 +136,7 @@ Public Class PMHAuto
             combo.AddItems(prefFlags(i).name)
         Next
         'Group Selection List Box
-        sel = group.AddControl(2, swControlType_e.swControlType_Selectionbox, "Views", swControlAlign_e.swControlAlign_LeftEdge, 3, _
+        sel = group.AddControl(10, swControlType_e.swControlType_Selectionbox, "Views", swControlAlign_e.swControlAlign_LeftEdge, 3, _
         "Choose the view on which the flags should be placed!")
         sel.Height = 70
 
@@ -180,9 +180,9 @@ err:
     End Function
 
     Private Sub OnClose(ByVal Reason As Integer) Implements SWPublished.PropertyManagerPage2Handler2.OnClose
-        ' On cancel only bOk changes, so nSelCnt, sFlagType and bAll keep their values from the
-        ' last OK.
-        If Reason = swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
+        ' Only OK places flags. On any other reason (Cancel, Escape, a closing drawing) only bOk
+        ' changes, so nSelCnt, sFlagType and bAll keep their values from the last OK.
+        If Reason <> swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
             bOk = False
             Exit Sub
         End If
@@ -327,8 +327,9 @@ err:
                     ' (0.2, 0.3).
                     x0 = outline(0) + (outline(2) - outline(0)) / 2
                     y0 = outline(1) + (outline(3) - outline(1)) / 2
-                    ' Arguments are passed as (dx, dy), so 0 means straight above the centre and
-                    ' π/2 means directly to the right. The view rotation is then subtracted.
+                    ' Arguments are passed as (dx, dy) and the angle is measured from the x axis, so
+                    ' 0 means directly to the right of the centre and π/2 straight above. The view
+                    ' rotation is then subtracted.
                     Angle = Atan2((pos(0) - x0), (pos(1) - y0)) - swView.Angle
 
                     If (moAnn.GetType = 7) Or (moAnn.GetType = 5) Then

@@ -271,9 +271,9 @@ err_Renamed:
   End Function
 
   Private Sub swPropMan_OnClose(ByVal Reason As Integer) Implements SWPublished.PropertyManagerPage2Handler2.OnClose
-    ' Only Cancel aborts. OK and the close button both count as confirming and store the control
-    ' states.
-    If Reason = swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
+    ' Only OK confirms and stores the control states. Cancel, Escape, a closing drawing and any
+    ' other reason abort.
+    If Reason <> swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
       bOk = False
     Else
       bOk = True

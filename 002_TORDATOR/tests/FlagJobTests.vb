@@ -92,6 +92,11 @@ Public Class FlagJobTests
         tool.anDelete()
         Flags(Doc)(0).Select(False)
         Flags(Doc)(2).Select(True)
+        ' Escape oder das Schließen der Zeichnung (weder OK noch Abbrechen) löscht nichts.
+        Dim handler As SWPublished.PropertyManagerPage2Handler2 = pmpDelete
+        handler.OnClose(3)
+        handler.AfterClose()
+        Assert.Equal("1,2,3", Counts(Doc))
         Page(pmpDelete).Close(True)
         Dim d = Saved()
         Assert.Equal({2}, Records(d).Keys)
@@ -167,7 +172,15 @@ Public Class FlagJobTests
     Public Sub AutoFlagsOnlyTheSelectedView()
         Dim tool = StartWithFlags()
         tool.anAuto()
+        ' Jedes Steuerelement der Seite hat eine eigene Id.
+        Dim ids = Page(pmpAuto).Controls.Select(Function(c) c.Id).ToList()
+        Assert.Equal(ids.Count, ids.Distinct().Count())
         Doc.Extension.SelectByID2("Ansicht2", "DRAWINGVIEW", 0, 0, 0, False, 0, Nothing, 0)
+        ' Escape oder das Schließen der Zeichnung (weder OK noch Abbrechen) setzt keine Marken.
+        Dim handler As SWPublished.PropertyManagerPage2Handler2 = pmpAuto
+        handler.OnClose(3)
+        handler.AfterClose()
+        Assert.Empty(Records(Doc))
         Page(pmpAuto).Close(True)
         Dim d = Saved()
         Assert.Equal({"D5@Skizze2@Teil"}, Records(d).Values.Select(AddressOf DimOf))

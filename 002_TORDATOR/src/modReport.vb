@@ -107,9 +107,9 @@ Module modReport
                     ' LFG reports skip markers whose first field equals prefHideOnLFG.
                     If sRepType = lstrLFG And Split(GetProp(oDoc, CStr(Flag)), "|")(0) = prefHideOnLFG Then
                         ' bFirstEmpty stays True until a row is written. The notice appears only
-                        ' when marker number (next free ID − 1) is hidden and no row has been made
-                        ' before it.
-                        If bFirstEmpty And (Flag = iLatestFreeFlagIDplus1 - 1) And sRepType = lstrLFG Then
+                        ' when the last marker checked (the highest, or marker 1 in descending
+                        ' order) is hidden and no row has been made before it.
+                        If bFirstEmpty And (i = iLatestFreeFlagIDplus1 - 1) And sRepType = lstrLFG Then
                             MessageBox.Show(My.Resources.Error_noListFlags, "TORDATOR", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     Else
@@ -381,22 +381,23 @@ Module modReport
                                     If dimen.GetToleranceType = swTolFIT Then
 
                                         If theApp.RevisionNumber >= "14.0.0" Then
-                                            ' Dots become commas before IsNumeric and CType, which
-                                            ' parse with the current culture. Only numeric entries
-                                            ' override the limits read from vTolVals: the shaft
-                                            ' value sets the lower limit and the hole value the
-                                            ' upper.
-                                            If IsNumeric(Replace(dimen.Tolerance.GetShaftFitValue, ".", ",")) Then
-                                                trcMsg("Welle: " & dimen.Tolerance.GetShaftFitValue & " (" & CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", ","), Double) & ")")
-                                                minValue = Round(convert(checkValue, toUnit), pref) + Round(convert(CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", ","), Double) / 1000, toUnit), tolpref)
-                                                sLowerTolerance = Round(convert(CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", ","), Double) / 1000, toUnit), tolpref).ToString
+                                            ' Dots become the current culture's decimal separator
+                                            ' before IsNumeric and CType, which parse with that
+                                            ' culture. Only numeric entries override the limits
+                                            ' read from vTolVals: the shaft value sets the lower
+                                            ' limit and the hole value the upper.
+                                            Dim sDec As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+                                            If IsNumeric(Replace(dimen.Tolerance.GetShaftFitValue, ".", sDec)) Then
+                                                trcMsg("Welle: " & dimen.Tolerance.GetShaftFitValue & " (" & CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", sDec), Double) & ")")
+                                                minValue = Round(convert(checkValue, toUnit), pref) + Round(convert(CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", sDec), Double) / 1000, toUnit), tolpref)
+                                                sLowerTolerance = Round(convert(CType(Replace(dimen.Tolerance.GetShaftFitValue, ".", sDec), Double) / 1000, toUnit), tolpref).ToString
                                                 sMinToleranceText = (CType(minValue, String))
                                             End If
 
-                                            If IsNumeric(Replace(dimen.Tolerance.GetHoleFitValue, ".", ",")) Then
+                                            If IsNumeric(Replace(dimen.Tolerance.GetHoleFitValue, ".", sDec)) Then
                                                 trcMsg("Lager: " & dimen.Tolerance.GetHoleFitValue)
-                                                numValue = Round(convert(checkValue, toUnit), pref) + Round(convert(CType(Replace(dimen.Tolerance.GetHoleFitValue, ".", ","), Double) / 1000, toUnit), tolpref)
-                                                sUpperTolerance = Round(convert(CType(Replace(dimen.Tolerance.GetHoleFitValue, ".", ","), Double) / 1000, toUnit), tolpref).ToString
+                                                numValue = Round(convert(checkValue, toUnit), pref) + Round(convert(CType(Replace(dimen.Tolerance.GetHoleFitValue, ".", sDec), Double) / 1000, toUnit), tolpref)
+                                                sUpperTolerance = Round(convert(CType(Replace(dimen.Tolerance.GetHoleFitValue, ".", sDec), Double) / 1000, toUnit), tolpref).ToString
                                                 sMaxToleranceText = (CType(numValue, String))
                                             End If
                                             sNominalText = CType(minValue, String) & " - " & CType(numValue, String)

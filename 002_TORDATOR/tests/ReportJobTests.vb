@@ -229,4 +229,17 @@ Public Class ReportJobTests
         Assert.True(pg.IsShown)
         Assert.Empty(Directory.GetFiles(shown))
     End Sub
+
+    <Fact>
+    Public Sub FitDeviationsWithADecimalPointAreReadOnADotCulture()
+        ' Auf einem Rechner mit Dezimalpunkt; Passung an D2 mit Abmaßen in mm.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Dim doc = theApp.ActiveDoc
+        doc.Extension.SelectByID2("D2@Skizze1@Halter.Part", "DIMENSION", 0, 0, 0, False, 0, Nothing, 0)
+        doc.EditDimensionProperties2(SwConst.swTolType_e.swTolFIT, 0, 0, "0.025", "-0.01", True, 9, 2, True, 12, 12, "", "", True, "", "", False)
+        Dim warn As Boolean = False
+        Dim warnings As String = ""
+        Dim data = createReportData(doc, "", warn, warnings, True, True, "DIN ISO 2768-1 m")
+        Assert.Equal({"19.99", "20.025", "-0.01", "0.025"}, {data(2, 4), data(2, 5), data(2, 6), data(2, 7)})
+    End Sub
 End Class

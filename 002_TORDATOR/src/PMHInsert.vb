@@ -863,7 +863,7 @@ ErrorTrap:
 
     Private Function OnHelp() As Boolean Implements SWPublished.PropertyManagerPage2Handler2.OnHelp
         trcMsg("hh.exe " & prefHomePath & "\doc\manual.chm")
-        Shell("hh.exe " & prefHomePath & "\doc\manual.chm", AppWinStyle.NormalFocus)
+        Shell("hh.exe """ & prefHomePath & "\doc\manual.chm""", AppWinStyle.NormalFocus)
     End Function
 
     Private Sub OnListboxSelectionChanged(ByVal Id As Integer, ByVal Item As Integer) Implements SWPublished.PropertyManagerPage2Handler2.OnListboxSelectionChanged

@@ -355,7 +355,7 @@ funcErr:
 
     Public Sub anHelp()
         trcMsg("hh.exe " & prefHomePath & "\doc\manual.chm")
-        Shell("hh.exe " & prefHomePath & "\doc\manual.chm", AppWinStyle.NormalFocus)
+        Shell("hh.exe """ & prefHomePath & "\doc\manual.chm""", AppWinStyle.NormalFocus)
     End Sub
 
     Public Sub anCreate()

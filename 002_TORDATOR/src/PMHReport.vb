@@ -673,8 +673,9 @@ errorHandler:   '****************************************
 
                         Else
                             If test(1).Length > 3 Then
-                                test(1) = Math.Round(CDbl(test(1)), 3)
-                                help_upper = test(0) & "," & test(1)
+                                ' More decimals are rounded on the whole value: "10,0024" gives
+                                ' "10,002" and "12,9996" gives "13,000".
+                                help_upper = Format(Math.Round(CDbl(help_upper), 3), "0.000")
                             Else
                                 help_upper = valueTable(i, 8)
                             End If

@@ -137,10 +137,11 @@ Public Class ReportJobTests
     Public Sub QdasFileHoldsTheKLinesOfEveryFlag()
         Dim dir = Path.Combine(shown, "qdas")
         Directory.CreateDirectory(dir)
-        ' Marke 7 auf dem Winkelmaß, Marke 8 auf dem Fasenmaß.
+        ' Marke 7 auf dem Winkelmaß, Marke 8 auf dem Fasenmaß, Marke 9 auf dem Maß mit vier Nachkommastellen.
         tool.anCreate()
         Place("D4@Skizze1@Halter.Part", 0.16, 0.22)
         Place("D6@Skizze1@Halter.Part", 0.26, 0.22)
+        Place("D7@Skizze1@Halter.Part", 0.21, 0.14)
         Page(pmpInsert).Close(True)
         Dim seen = Report({12, 14}, Sub()
                                          Dim f = Windows.Forms.Application.OpenForms.OfType(Of frmQDAS)().Single()
@@ -150,13 +151,14 @@ Public Class ReportJobTests
                                      End Sub)
         Assert.Contains("TORDATOR", seen)
         Dim k = File.ReadAllLines(Path.Combine(dir, "pruef.dfd"))
-        Assert.Equal("K0100 8", k(0))
+        Assert.Equal("K0100 9", k(0))
         For Each line In {"K2002/1 12,5 -0,05 +0,1", "K2003/1 12.45", "K2101/1 12.500", "K2110/1 12.450000", "K2111/1 12.600000",
                           "K2112/1 -0.050", "K2113/1 +0.100", "K2101/2 20.000", "K2112/2 -0.200", "K2113/2 +0.200",
                           "K2003/3 25±0.0125", "K2009/3 202", "K2101/3 25.000", "K2110/3 24.987500", "K2111/3 25.012500",
                           "K2112/3 -0.0125", "K2113/3 +0.0125",
                           "K2002/4 Kanten gebrochen", "K2802/4 Kanten gebrochen", "K2243/4 4_Kanten gebrochen.bmp", "K2802/6 ", "K2900/6",
-                          "K2003/7 30", "K2009/7 201", "K2120/1 1", "K2121/1 1", "K2120/8 0", "K2121/8 0"}
+                          "K2003/7 30", "K2009/7 201", "K2120/1 1", "K2121/1 1", "K2120/8 0", "K2121/8 0",
+                          "K2101/9 10.002"}
             Assert.Contains(line, k)
         Next
         Assert.True(File.Exists(Path.Combine(dir, "1_D1@Skizze1@Halter.Part.bmp")))

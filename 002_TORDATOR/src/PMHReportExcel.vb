@@ -206,9 +206,13 @@ initPage_Error:
                 maus = i
                 If Split(GetProp(doc, maus), "|")(0) = prefstrLabelType_Funktion Then
                     'Funktionsmarke
-                    writeLine_Renamed(GetProp(doc, CStr(i)), sheetFunc, maxIntTol + rowF, i, False)
+                    ' Past the template's last function sheet (more than 40 markers) a marker is
+                    ' left out rather than written over a dimension sheet.
+                    If rowF <= 20 Then writeLine_Renamed(GetProp(doc, CStr(i)), sheetFunc, maxIntTol + rowF, i, False)
                     rowF = rowF + 1
-                    If rowF > 20 Then
+                    ' The next sheet is taken only when another function marker follows and the
+                    ' template has one, so a full last sheet leaves no empty sheet behind.
+                    If rowF > 20 And noFuncs > noSheetsFunc * 20 And noSheetsFunc < iFuncs Then
                         sheetFuncNr = sheetFuncNr + 1
                         noSheetsFunc = noSheetsFunc + 1
                         sheetFunc = workBk.Worksheets(sheetFuncNr)
@@ -216,9 +220,9 @@ initPage_Error:
                     End If
                 Else
                     'Massmarke
-                    writeLine_Renamed(GetProp(doc, CStr(i)), sheetMass, maxExtTol + rowM, i, True)
+                    If rowM <= 20 Then writeLine_Renamed(GetProp(doc, CStr(i)), sheetMass, maxExtTol + rowM, i, True)
                     rowM = rowM + 1
-                    If rowM > 20 Then
+                    If rowM > 20 And noExtTols > noSheetsMass * 20 And noSheetsMass < iMass Then
                         sheetMassNr = sheetMassNr + 1
                         noSheetsMass = noSheetsMass + 1
                         sheetMass = workBk.Worksheets(sheetMassNr)
@@ -426,8 +430,11 @@ anReportError:
                     dimPrefix = dimPrefix + fc.GetText(2)
                 End If
 
+                ' Without tolerance calculation the limits are not written to columns 11 and 13.
                 If (calcTol.Checked = False) Then
                     obZahlText = ""
+                    obZahlSmallText = ""
+                    tolSmallText = ""
                 End If
 
                 trcMsg("allDimText: " & dimPrefix)

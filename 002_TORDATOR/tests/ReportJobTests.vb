@@ -171,19 +171,22 @@ Public Class ReportJobTests
     End Sub
 
     <Theory>
-    <InlineData("Lieferant", 0)>
-    <InlineData("Dorlerix", 1)>
-    Public Sub ExcelFormatReportFillsTheFunctionAndDimensionSheets(template As String, item As Integer)
+    <InlineData("Lieferant", 0, True)>
+    <InlineData("Dorlerix", 1, True)>
+    <InlineData("Lieferant", 0, False)>
+    Public Sub ExcelFormatReportFillsTheFunctionAndDimensionSheets(template As String, item As Integer, calc As Boolean)
         prefReportFileType = "excel"
         tool.anReport()
         Dim pg = Page(pmpReportExcel)
         CType(pg.GetControl(2), PropertyManagerPageCombobox).CurrentSelection = item
+        ' Ohne "Toleranzen berechnen" bleiben die Grenzmaße in den Spalten 11 und 13 leer.
+        Click(pg, pg.GetControl(1), calc)
         pg.Close(True)
         Dim book = ShownBook()
         Assert.Equal("Prüfbericht " & template, book.Worksheet(1).Cell(1, 1).GetString())
         Assert.Equal({"Deckblatt", "Funktion 1", "Maße 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
         Assert.Equal({"Δ1|12,5  -0,05 +0,1||", "|||"}, Rows(book.Worksheet(2), 35, 36, 1, 2, 11, 13))
-        Assert.Equal({"2|20||", "3|Ø 25 ± 0,0125|24,9875|25,0125", "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
+        Assert.Equal({"2|20||", If(calc, "3|Ø 25 ± 0,0125|24,9875|25,0125", "3|Ø 25 ± 0,0125||"), "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
                      Rows(book.Worksheet(3), 35, 40, 1, 2, 11, 13))
     End Sub
 
@@ -230,5 +233,29 @@ Public Class ReportJobTests
         End Using
         Assert.True(pg.IsShown)
         Assert.Empty(Directory.GetFiles(shown))
+    End Sub
+
+    <Fact>
+    Public Sub ExcelFormatReportKeepsFunctionMarkersPastFortyOffTheDimensionSheets()
+        ' Marken 7-47 sind Funktionsmarken mit Text: mit Marke 1 sind es 42, mehr als die 40 Zeilen der zwei
+        ' Funktionsblätter der Vorlage.
+        For n = 7 To 47
+            theApp.ActiveDoc.AddCustomInfo3("", "FLAG_" & n, 30, "Funktion|#F" & n & "|*|*|*|" & n)
+        Next
+        prefReportFileType = "excel"
+        tool.anReport()
+        Dim pg = Page(pmpReportExcel)
+        Using closer As New DialogCloser()
+            pg.Close(True)
+            Assert.Single(closer.Seen) ' die Warnung "mehr als 40 Funktionsmarken"
+        End Using
+        Dim book = ShownBook()
+        Assert.Equal({"Deckblatt", "Funktion 1", "Funktion 2", "Maße 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
+        ' Die ersten 40 Funktionsmarken füllen beide Funktionsblätter, die Marken 46 und 47 bleiben weg.
+        Assert.Equal({"Δ7|F7", "Δ25|F25", "Δ26|F26", "Δ45|F45"}, {Rows(book.Worksheet(2), 36, 36, 1, 2)(0), Rows(book.Worksheet(2), 54, 54, 1, 2)(0),
+                                                                 Rows(book.Worksheet(3), 35, 35, 1, 2)(0), Rows(book.Worksheet(3), 54, 54, 1, 2)(0)})
+        ' Die Maßmarken stehen unverändert auf dem Maßblatt.
+        Assert.Equal({"2|20||", "3|Ø 25 ± 0,0125|24,9875|25,0125", "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
+                     Rows(book.Worksheet(4), 35, 40, 1, 2, 11, 13))
     End Sub
 End Class

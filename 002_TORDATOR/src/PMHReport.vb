@@ -997,6 +997,7 @@ errorHandler:   '****************************************
         nextflagid = GetNextFlagID(oDoc)
 
         trcMsg("createExcelOleReport...")
+        On Error GoTo errorHandler
 
         frmText = New frmText
         frmMessage.Label1.Text = "Load Excel"
@@ -1134,10 +1135,16 @@ errorHandler:   '****************************************
         theApp.Frame().SetStatusBarText("")
 
         ReDim SheetBoundaries(5)
-        filename = prefDataDir & "\report_sheet_" & counter_page & ".xls"
-        If theFileSys.FileExists(filename) Then theFileSys.DeleteFile(filename, True)
-        setExcelProp(xlSheet, oDoc, swModel)
-        xlBook.SaveAs(filename)
+        ' When the flags filled the last page exactly, that page is already saved and the fresh
+        ' workbook after it stays empty, so no further page is saved.
+        If x = 1 And counter_page > 1 Then
+            counter_page = counter_page - 1
+        Else
+            filename = prefDataDir & "\report_sheet_" & counter_page & ".xls"
+            If theFileSys.FileExists(filename) Then theFileSys.DeleteFile(filename, True)
+            setExcelProp(xlSheet, oDoc, swModel)
+            xlBook.SaveAs(filename)
+        End If
         objExcel.Quit()
         objExcel = Nothing
 
@@ -1160,6 +1167,14 @@ errorHandler:   '****************************************
             swOLE.Boundaries = SheetBoundaries
         Next
         trcMsg("createExcelOleReport() end")
+        Exit Sub
+
+errorHandler:   '****************************************
+
+        ' The hidden Excel instance is shown, so it does not keep running unseen, and the error
+        ' goes on to the caller as before.
+        If Not objExcel Is Nothing Then objExcel.Visible = True
+        Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 
@@ -1748,7 +1763,8 @@ errorHandler:   '****************************************
         For i = 0 To noOfPropPos - 1
             Excel_cell = oSheet.Cells.Item(aPropPos(i).y, aPropPos(i).x)
             value = Excel_cell.Text
-            If Left(value, 10) = "$PRPSHEET:" Then
+            ' Without a model (no view on the first sheet) the $PRPSHEET: marker stays unresolved.
+            If Left(value, 10) = "$PRPSHEET:" And Not oMod Is Nothing Then
                 oSheet.Cells.Item(aPropPos(i).y, aPropPos(i).x) = oMod.GetCustomInfoValue("", Mid(value, 11))
             End If
             If Left(value, 5) = "$PRP:" Then
@@ -1823,6 +1839,7 @@ errorHandler:   '****************************************
                         excel.Checked = False
                         excelSheets.Checked = False
                         excelOle.Checked = False
+                        excel_no_cover.Checked = False
 
                     End If
                     If (excelSheets.Checked Or excel.Checked Or excelOle.Checked Or excel_no_cover.Checked) And blnDialogCancelled > 0 Then

@@ -137,10 +137,11 @@ Public Class ReportJobTests
     Public Sub QdasFileHoldsTheKLinesOfEveryFlag()
         Dim dir = Path.Combine(shown, "qdas")
         Directory.CreateDirectory(dir)
-        ' Marke 7 auf dem Winkelmaß, Marke 8 auf dem Fasenmaß.
+        ' Marke 7 auf dem Winkelmaß, Marke 8 auf dem Fasenmaß, Marke 9 auf dem Maß mit vier Nachkommastellen.
         tool.anCreate()
         Place("D4@Skizze1@Halter.Part", 0.16, 0.22)
         Place("D6@Skizze1@Halter.Part", 0.26, 0.22)
+        Place("D7@Skizze1@Halter.Part", 0.21, 0.14)
         Page(pmpInsert).Close(True)
         Dim seen = Report({12, 14}, Sub()
                                          Dim f = Windows.Forms.Application.OpenForms.OfType(Of frmQDAS)().Single()
@@ -150,13 +151,14 @@ Public Class ReportJobTests
                                      End Sub)
         Assert.Contains("TORDATOR", seen)
         Dim k = File.ReadAllLines(Path.Combine(dir, "pruef.dfd"))
-        Assert.Equal("K0100 8", k(0))
+        Assert.Equal("K0100 9", k(0))
         For Each line In {"K2002/1 12,5 -0,05 +0,1", "K2003/1 12.45", "K2101/1 12.500", "K2110/1 12.450000", "K2111/1 12.600000",
                           "K2112/1 -0.050", "K2113/1 +0.100", "K2101/2 20.000", "K2112/2 -0.200", "K2113/2 +0.200",
                           "K2003/3 25±0.0125", "K2009/3 202", "K2101/3 25.000", "K2110/3 24.987500", "K2111/3 25.012500",
                           "K2112/3 -0.0125", "K2113/3 +0.0125",
                           "K2002/4 Kanten gebrochen", "K2802/4 Kanten gebrochen", "K2243/4 4_Kanten gebrochen.bmp", "K2802/6 ", "K2900/6",
-                          "K2003/7 30", "K2009/7 201", "K2120/1 1", "K2121/1 1", "K2120/8 0", "K2121/8 0"}
+                          "K2003/7 30", "K2009/7 201", "K2120/1 1", "K2121/1 1", "K2120/8 0", "K2121/8 0",
+                          "K2101/9 10.002"}
             Assert.Contains(line, k)
         Next
         Assert.True(File.Exists(Path.Combine(dir, "1_D1@Skizze1@Halter.Part.bmp")))
@@ -169,19 +171,22 @@ Public Class ReportJobTests
     End Sub
 
     <Theory>
-    <InlineData("Lieferant", 0)>
-    <InlineData("Dorlerix", 1)>
-    Public Sub ExcelFormatReportFillsTheFunctionAndDimensionSheets(template As String, item As Integer)
+    <InlineData("Lieferant", 0, True)>
+    <InlineData("Dorlerix", 1, True)>
+    <InlineData("Lieferant", 0, False)>
+    Public Sub ExcelFormatReportFillsTheFunctionAndDimensionSheets(template As String, item As Integer, calc As Boolean)
         prefReportFileType = "excel"
         tool.anReport()
         Dim pg = Page(pmpReportExcel)
         CType(pg.GetControl(2), PropertyManagerPageCombobox).CurrentSelection = item
+        ' Ohne "Toleranzen berechnen" bleiben die Grenzmaße in den Spalten 11 und 13 leer.
+        Click(pg, pg.GetControl(1), calc)
         pg.Close(True)
         Dim book = ShownBook()
         Assert.Equal("Prüfbericht " & template, book.Worksheet(1).Cell(1, 1).GetString())
         Assert.Equal({"Deckblatt", "Funktion 1", "Maße 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
         Assert.Equal({"Δ1|12,5  -0,05 +0,1||", "|||"}, Rows(book.Worksheet(2), 35, 36, 1, 2, 11, 13))
-        Assert.Equal({"2|20||", "3|Ø 25 ± 0,0125|24,9875|25,0125", "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
+        Assert.Equal({"2|20||", If(calc, "3|Ø 25 ± 0,0125|24,9875|25,0125", "3|Ø 25 ± 0,0125||"), "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
                      Rows(book.Worksheet(3), 35, 40, 1, 2, 11, 13))
     End Sub
 
@@ -250,5 +255,29 @@ Public Class ReportJobTests
         Dim warnings As String = ""
         Dim data = createReportData(doc, "", warn, warnings, True, True, "DIN ISO 2768-1 m")
         Assert.Equal({"19.99", "20.025", "-0.01", "0.025"}, {data(2, 4), data(2, 5), data(2, 6), data(2, 7)})
+    End Sub
+
+    <Fact>
+    Public Sub ExcelFormatReportKeepsFunctionMarkersPastFortyOffTheDimensionSheets()
+        ' Marken 7-47 sind Funktionsmarken mit Text: mit Marke 1 sind es 42, mehr als die 40 Zeilen der zwei
+        ' Funktionsblätter der Vorlage.
+        For n = 7 To 47
+            theApp.ActiveDoc.AddCustomInfo3("", "FLAG_" & n, 30, "Funktion|#F" & n & "|*|*|*|" & n)
+        Next
+        prefReportFileType = "excel"
+        tool.anReport()
+        Dim pg = Page(pmpReportExcel)
+        Using closer As New DialogCloser()
+            pg.Close(True)
+            Assert.Single(closer.Seen) ' die Warnung "mehr als 40 Funktionsmarken"
+        End Using
+        Dim book = ShownBook()
+        Assert.Equal({"Deckblatt", "Funktion 1", "Funktion 2", "Maße 1"}, book.Worksheets.Select(Function(w) w.Name).ToArray())
+        ' Die ersten 40 Funktionsmarken füllen beide Funktionsblätter, die Marken 46 und 47 bleiben weg.
+        Assert.Equal({"Δ7|F7", "Δ25|F25", "Δ26|F26", "Δ45|F45"}, {Rows(book.Worksheet(2), 36, 36, 1, 2)(0), Rows(book.Worksheet(2), 54, 54, 1, 2)(0),
+                                                                 Rows(book.Worksheet(3), 35, 35, 1, 2)(0), Rows(book.Worksheet(3), 54, 54, 1, 2)(0)})
+        ' Die Maßmarken stehen unverändert auf dem Maßblatt.
+        Assert.Equal({"2|20||", "3|Ø 25 ± 0,0125|24,9875|25,0125", "4|Kanten gebrochen||", "5|┴S 0.05 A ||", "6|||", "|||"},
+                     Rows(book.Worksheet(4), 35, 40, 1, 2, 11, 13))
     End Sub
 End Class

@@ -208,7 +208,8 @@ Friend Class frmFlagList
 
     Private Sub AnzeigenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnzeigenToolStripMenuItem.Click
         Dim tliFlag As ListViewItem
-        ' Requires a selected row; with none, Item(0) throws.
+        ' Requires a selected row; with none, nothing is shown.
+        If tabflags.SelectedItems.Count = 0 Then Exit Sub
         tliFlag = tabflags.SelectedItems.Item(0)
         selectFlag(tliFlag.Text, True, False)
     End Sub
@@ -331,7 +332,9 @@ seAbbruch:
         Dim swSelMgr As LanroLio.SelectionMgr
         swSelMgr = swModel.SelectionManager
 
-        ' Acts on the focused row, not on the selected rows. This handler has no error trap.
+        ' Acts on the focused row, not on the selected rows; with none, nothing is attached. This
+        ' handler has no error trap.
+        If tabflags.FocusedItem Is Nothing Then Exit Sub
         Dim strFlag As String = tabflags.Items.Item(tabflags.FocusedItem.Index).Text
 
         Dim propText() As String
@@ -406,7 +409,8 @@ seAbbruch:
 
     Private Sub LöschenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LöschenToolStripMenuItem.Click
         ' The stored flag is deleted before its row, so the list never shows a flag that is
-        ' already gone.
+        ' already gone. With no selected row nothing is deleted.
+        If tabflags.SelectedItems.Count = 0 Then Exit Sub
         Dim strFlag As String = tabflags.SelectedItems.Item(0).Text
         deleteFlag(strFlag)
         tabflags.Items.RemoveAt(tabflags.SelectedItems(0).Index)

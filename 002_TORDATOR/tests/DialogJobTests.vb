@@ -41,6 +41,12 @@ Public Class DialogJobTests
         Assert.Equal({"1;1;;D1@Skizze1@Teil", "2;2;X;D2@Skizze1@Teil", "3;3;;D3@Skizze1@Teil"}, Rows(list))
         Assert.Equal(New System.Drawing.Point(40, 30), list.Location)
 
+        ' Ohne gewählte Zeile zeigen und löschen die Menüpunkte nichts.
+        Assert.Empty(list.tabflags.SelectedItems)
+        list.AnzeigenToolStripMenuItem.PerformClick()
+        list.LöschenToolStripMenuItem.PerformClick()
+        Assert.Equal({"1;1;;D1@Skizze1@Teil", "2;2;X;D2@Skizze1@Teil", "3;3;;D3@Skizze1@Teil"}, Rows(list))
+
         ' Kontextmenü: Marke 2 an D4 hängen, Marke 1 zeigen, Marke 3 löschen.
         SelectDim("D4@Skizze1@Teil")
         list.tabflags.FocusedItem = list.tabflags.Items(1)
@@ -86,6 +92,16 @@ Public Class DialogJobTests
             Assert.Equal({"TORDATOR"}, closer.Seen)
         End Using
         Assert.Equal("Funktion|D1@Skizze1@Teil|A||Ansicht1|1", GetProp(Doc, "1"))
+        list.Close()
+
+        ' Auf einer Zeichnung ohne Marken hat die leere Liste keine fokussierte Zeile; Anhängen hängt nichts an.
+        TestHost.Start("flags.drw").anFlags()
+        list = System.Windows.Forms.Application.OpenForms.OfType(Of frmFlagList)().Last()
+        SelectDim("D4@Skizze1@Teil")
+        Assert.Null(list.tabflags.FocusedItem)
+        list.MarkeAnSelektierterBemassungHängenToolStripMenuItem.PerformClick()
+        Assert.Empty(list.tabflags.Items)
+        Assert.Equal("", GetProp(Doc, "1"))
         list.Close()
     End Sub
 

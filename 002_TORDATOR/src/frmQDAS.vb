@@ -42,7 +42,8 @@ Public Class frmQDAS
     End Sub
 
     ''' <summary>
-    ''' This needs an active document. With none, swModel is Nothing and reading its title fails.
+    ''' The name is taken from the active document's title. With no document open, the name in
+    ''' the box stays.
     ''' </summary>
     Private Sub qdas_file_name_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles qdas_file_name.CheckedChanged
         Dim stItemArray() As String
@@ -55,6 +56,7 @@ Public Class frmQDAS
 
         If qdas_file_name.Checked = True Then
             txt_qdas_name.Enabled = False
+            If swModel Is Nothing Then Exit Sub
             ' get file name
             stName = swModel.GetTitle
             ' remove version information

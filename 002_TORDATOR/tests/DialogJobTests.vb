@@ -284,6 +284,12 @@ Public Class DialogJobTests
         f.btn_qdas_path.PerformClick()
         Assert.Equal(Global.TORDATOR.My.Resources.QDAS_lbl_error_no_filename, f.lbl_error.Text)
         Assert.True(f.lbl_error.Visible And Not f.IsDisposed)
+
+        ' Ohne offenes Dokument bleibt der Name im Feld, wenn er aus dem Titel kommen soll.
+        theApp = New LanroLio.LanroLio()
+        f.txt_qdas_name.Text = "teil"
+        f.qdas_file_name.Checked = True
+        Assert.Equal("teil", f.txt_qdas_name.Text)
         f.Close()
     End Sub
 End Class

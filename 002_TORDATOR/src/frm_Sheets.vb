@@ -9,8 +9,8 @@ Friend Class frm_Sheets
 		
 		Dim LI As Short
 		Dim i, h As Object
-		' Only the first two boxes decide whether pictures are used at all.
-		If Check1(0).Checked = False And Check1(1).Checked = False Then
+		' With no box checked at all, no pictures are used.
+		If Not Controls.OfType(Of System.Windows.Forms.CheckBox)().Any(Function(c) c.Checked) Then
 			prefPicture = False
 		Else
 			For i = 0 To Check1.UBound
@@ -60,8 +60,8 @@ Friend Class frm_Sheets
 		
 		lbl_frmSheets.Text = lstrLBfrm_Sheets
 		cmd_crReport.Text = lstrTTBerichtErzeugen
-		' The height does not depend on the number of sheets.
-		Me.Height = VB6.TwipsToPixelsY(yMust + 3750)
+		' The form grows with the number of sheets, so the last box stays above the button.
+		Me.Height = VB6.TwipsToPixelsY(System.Math.Max(yMust + 3750, yMust + 450 * UBound(vSheetNames) + 1800))
 		cmd_crReport.Top = VB6.TwipsToPixelsY(VB6.PixelsToTwipsY(Me.Height) - 900)
 		
 		VB6.ShowForm(Me, Bfrm, Nothing)

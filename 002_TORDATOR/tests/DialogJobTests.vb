@@ -238,6 +238,18 @@ Public Class DialogJobTests
         Assert.True(prefPicture)
         Assert.Equal(1, Value_Report_Tiffs)
         Assert.Equal("Blatt2", vSheetNames(0))
+
+        ' Acht Blätter: jedes Kästchen liegt über der Schaltfläche; allein das dritte gewählt gibt Bilder.
+        vSheetNames = Enumerable.Range(1, 8).Select(Function(n) "Blatt" & n).ToArray()
+        Value_Report_Tiffs = 0
+        f = New frm_Sheets()
+        f.Show()
+        Assert.True(f.Check1(7).Bottom <= f.cmd_crReport.Top And f.cmd_crReport.Bottom <= f.ClientSize.Height, f.Check1(7).Bounds.ToString() & " " & f.cmd_crReport.Bounds.ToString() & " " & f.ClientSize.ToString())
+        f.Check1(2).Checked = True
+        f.cmd_crReport.PerformClick()
+        Assert.True(prefPicture)
+        Assert.Equal(1, Value_Report_Tiffs)
+        Assert.Equal("Blatt3", vSheetNames(0))
     End Sub
 
     <Fact>

@@ -20,24 +20,26 @@ Partial Friend Class frmPrefs
 
             ' Each text box holds a custom property name. The qdas_ globals receive that
             ' property's value read from the active model, while the INI below stores the names
-            ' themselves.
-            query.Fieldname = CStr(Me.txtTeilebzg.Text)
-            qdas_Teilebezeichnung = query.CustomInfo_Value
+            ' themselves. With no active document the qdas_ globals keep their values.
+            If Not query.swModel Is Nothing Then
+                query.Fieldname = CStr(Me.txtTeilebzg.Text)
+                qdas_Teilebezeichnung = query.CustomInfo_Value
 
-            query.Fieldname = CStr(Me.txtTeileAenderungstand.Text)
-            qdas_aenderungsstand_part = query.CustomInfo_Value
+                query.Fieldname = CStr(Me.txtTeileAenderungstand.Text)
+                qdas_aenderungsstand_part = query.CustomInfo_Value
 
-            query.Fieldname = CStr(Me.txtTeilenr.Text)
-            qdas_Teilenummer = query.CustomInfo_Value
+                query.Fieldname = CStr(Me.txtTeilenr.Text)
+                qdas_Teilenummer = query.CustomInfo_Value
 
-            query.Fieldname = CStr(Me.txtZeichnungsaend.Text)
-            qdas_Zeichnungsänderung = query.CustomInfo_Value
+                query.Fieldname = CStr(Me.txtZeichnungsaend.Text)
+                qdas_Zeichnungsänderung = query.CustomInfo_Value
 
-            query.Fieldname = CStr(Me.txtBemerkung.Text)
-            qdas_Bemerkung = query.CustomInfo_Value
+                query.Fieldname = CStr(Me.txtBemerkung.Text)
+                qdas_Bemerkung = query.CustomInfo_Value
 
-            query.Fieldname = CStr(Me.txtZeichnungsnr.Text)
-            qdas_Zeichnungsnummer = query.CustomInfo_Value
+                query.Fieldname = CStr(Me.txtZeichnungsnr.Text)
+                qdas_Zeichnungsnummer = query.CustomInfo_Value
+            End If
 
             WritePrivateProfileString("QDAS", "Teilebzg", CStr(Me.txtTeilebzg.Text), prefIniFile)
             WritePrivateProfileString("QDAS", "TeileAenderungstand", CStr(Me.txtTeileAenderungstand.Text), prefIniFile)
@@ -227,15 +229,17 @@ Partial Friend Class frmPrefs
 
             ' Only when neither tolerance table is active is the general tolerance written to the
             ' INI and stamped on the active model. With no active document, swModel is Nothing and
-            ' the call fails into the Catch.
+            ' only the INI gets it.
             If Me.activeTolTable.CheckState = CheckState.Unchecked And Me.activeUserTolTable.CheckState = CheckState.Unchecked Then
                 WritePrivateProfileString("General", "GenTolerance", "DIN ISO 2768-1 m", prefIniFile)
                 swModel = CType(theApp.ActiveDoc, ModelDoc2)
                 ' The empty configuration name targets the file-level custom properties.
                 ' AddCustomInfo3 adds the property only when it is absent, so the next line is
                 ' what sets the value on an existing one.
-                swModel.AddCustomInfo3("", "TORDATOR_GenTol", swCustomInfoType_e.swCustomInfoText, "DIN ISO 2768-1 m")
-                swModel.CustomInfo2("", "TORDATOR_GenTol") = "DIN ISO 2768-1 m"
+                If Not swModel Is Nothing Then
+                    swModel.AddCustomInfo3("", "TORDATOR_GenTol", swCustomInfoType_e.swCustomInfoText, "DIN ISO 2768-1 m")
+                    swModel.CustomInfo2("", "TORDATOR_GenTol") = "DIN ISO 2768-1 m"
+                End If
             End If
 
             If Me.activeUserTolTable.CheckState = CheckState.Checked Then

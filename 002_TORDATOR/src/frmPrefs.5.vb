@@ -85,10 +85,13 @@ Partial Friend Class frmPrefs
 
     ''' <summary>
     ''' pt must be in the client coordinates of window. The tip appears 50 px right of and 1 px
-    ''' below the pointer so the cursor does not cover it, and it closes after 2000 ms.
+    ''' below the pointer so the cursor does not cover it, and it closes after 2000 ms. OwnerDraw
+    ''' is set for each tip and stays so while it is shown, because Draw comes when the tip
+    ''' paints, after Show has returned.
     ''' </summary>
-    Private Sub Tooltip_Text(ByVal text As String, ByVal window As IWin32Window, ByVal pt As Point)
+    Private Sub Tooltip_Text(ByVal text As String, ByVal window As IWin32Window, ByVal pt As Point, Optional ByVal ownerDraw As Boolean = False)
 
+        ToolTip1.OwnerDraw = ownerDraw
         ToolTip1.Show(text, window, pt.X + 50, pt.Y + 1, 2000)
     End Sub
 
@@ -134,18 +137,14 @@ Partial Friend Class frmPrefs
     End Sub
 
     ''' <summary>
-    ''' OwnerDraw is reset right after Show so the image layout applies only to this tip and not to
-    ''' the next field hovered.
+    ''' Only these tips are owner-drawn with the image; the next field hovered turns OwnerDraw off
+    ''' again through Tooltip_Text.
     ''' </summary>
     Private Sub txtExcelPosX_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelPosX.MouseHover
-        ToolTip1.OwnerDraw = True
-        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosX, txtExcelPosX.PointToClient(Control.MousePosition))
-        ToolTip1.OwnerDraw = False
+        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosX, txtExcelPosX.PointToClient(Control.MousePosition), True)
     End Sub
     Private Sub txtExcelPosY_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelPosY.MouseHover
-        ToolTip1.OwnerDraw = True
-        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosY, txtExcelPosY.PointToClient(Control.MousePosition))
-        ToolTip1.OwnerDraw = False
+        Tooltip_Text(My.Resources.FormPref_Excel_Offset, txtExcelPosY, txtExcelPosY.PointToClient(Control.MousePosition), True)
     End Sub
     Private Sub txtExcelXlt_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelXlt.MouseHover
         Tooltip_Text(My.Resources.FormPref_Excel_SimpTemplate, txtExcelXlt, txtExcelXlt.PointToClient(Control.MousePosition))
@@ -222,7 +221,7 @@ Partial Friend Class frmPrefs
 
 
     ''' <summary>
-    ''' This rejects non-numeric text, and also zero, because a row offset of 0 is not allowed.
+    ''' This rejects non-numeric text, and also anything below 1, the minimum row offset.
     ''' </summary>
     Private Sub txtexcel_row_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtexcel_row.TextChanged
 
@@ -239,7 +238,7 @@ Partial Friend Class frmPrefs
         ' TextChanged event that follows ends here silently, with no second message box.
         If Not IsNumeric(txtexcel_row.Text) Then
             txtexcel_row.Text = ""
-        ElseIf txtexcel_row.Text = 0 Then
+        ElseIf txtexcel_row.Text < 1 Then
 
 
             MessageBox.Show(msgrowzero, "TORDATOR", MessageBoxButtons.OK)

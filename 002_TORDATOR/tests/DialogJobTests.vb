@@ -158,6 +158,20 @@ Public Class DialogJobTests
         Assert.Equal({"2", "7", "3", "150", "Prüf"}, {prefExcelPosX, prefExcelPosY, prefLineOffset, prefDPI, prefFlagC.name})
         Assert.Equal({"C:\qdas", "teil"}, {pref_QDAS_Dir, pref_QDAS_name})
         Assert.Equal("Benennung", qdas_Teilebezeichnung)
+
+        ' Ohne offenes Dokument wird alles gespeichert, auch mit beiden Toleranztabellen aus.
+        theApp = New LanroLio.LanroLio()
+        Using New DialogCloser(Sub(f)
+                                   Dim p = DirectCast(f, frmPrefs)
+                                   p.activeTolTable.Checked = False
+                                   p.activeUserTolTable.Checked = False
+                                   p.txt_DPI.Text = "200"
+                                   p.txtLabelName(2).Text = "Prüf2"
+                                   p.btnOk.PerformClick()
+                               End Sub)
+            tool.anOptions()
+        End Using
+        Assert.Equal({"200", "DIN ISO 2768-1 m", "", "Prüf2"}, {Ini("General", "Tiff_DPI"), Ini("General", "GenTolerance"), Ini("General", "userTolTable"), Ini("FlagC", "name")})
     End Sub
 
     <Fact>
@@ -173,6 +187,21 @@ Public Class DialogJobTests
             Assert.Equal({"TORDATOR"}, closer.Seen)
         End Using
         Assert.Equal("", p.txtexcel_row.Text)
+
+        ' Der Tipp am Excel-Versatz wird, wenn er sich malt, mit dem Bild selbst gezeichnet.
+        Dim tip = DirectCast(GetType(frmPrefs).GetProperty("ToolTip1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), System.Windows.Forms.ToolTip)
+        Dim drawn = 0
+        AddHandler tip.Draw, Sub() drawn += 1
+        p.TabControl1.SelectedTab = p.TabControl1.TabPages.Cast(Of System.Windows.Forms.TabPage)().First(Function(t) t.Contains(p.txtExcelPosX))
+        p.Show()
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseHover", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.txtExcelPosX, {EventArgs.Empty})
+        For i = 1 To 50
+            If drawn > 0 Then Exit For
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+        Assert.True(drawn > 0)
+        p.Close()
     End Sub
 
     <Fact>

@@ -251,13 +251,13 @@ Module modNLS
         ' matching entry in the language file. The third argument is a German literal in almost
         ' every call.
         lstrTabGeneral = modTools.getString(strPrefLang, "lstrTabGeneral", "Allgemein", modTools.prefLangFile)
-        lstrhint_delFlag = modTools.getString(strPrefLang, "lstrhint_tolerances", "Prüfmarke löschen", modTools.prefLangFile)
+        lstrhint_delFlag = modTools.getString(strPrefLang, "lstrhint_delFlag", "Prüfmarke löschen", modTools.prefLangFile)
         lstrhint_tolerances = modTools.getString(strPrefLang, "lstrhint_tolerances", "Toleranzen berechnen", modTools.prefLangFile)
-        lstrhint_generaltolerance_calc = modTools.getString(strPrefLang, "lstrhint_generaltolerance", "Allgemeine Toleranzen berechnen", modTools.prefLangFile)
+        lstrhint_generaltolerance_calc = modTools.getString(strPrefLang, "lstrhint_generaltolerance_calc", "Allgemeine Toleranzen berechnen", modTools.prefLangFile)
         lstrhint_generaltolerance = modTools.getString(strPrefLang, "lstrhint_generaltolerance", "Allgemeine Toleranzen", modTools.prefLangFile)
         lstrhint_addpicture = modTools.getString(strPrefLang, "lstrhint_addpicture", "Zeichnung zum Word-Bericht hinzufügen", modTools.prefLangFile)
         lstrhint_wordreport = modTools.getString(strPrefLang, "lstrhint_wordreport", "Word-Bericht erzeugen", modTools.prefLangFile)
-        lstrhint_excel_no_cover = modTools.getString(strPrefLang, "lstrhint_excelondrawing", "Excelbericht ohne Deckblatt erzeugen", modTools.prefLangFile)
+        lstrhint_excel_no_cover = modTools.getString(strPrefLang, "lstrhint_excel_no_cover", "Excelbericht ohne Deckblatt erzeugen", modTools.prefLangFile)
         lstrhint_excelondrawing = modTools.getString(strPrefLang, "lstrhint_excelondrawing", "Excelbericht auf die Zeichnung", modTools.prefLangFile)
         lstrhint_excelsheets = modTools.getString(strPrefLang, "lstrhint_excelsheets", "Mehrseitiger Excelprüfbericht mit Deckblatt", modTools.prefLangFile)
         lstrhint_excel = modTools.getString(strPrefLang, "lstrhint_excel", "Create a simple excel report", modTools.prefLangFile)
@@ -277,7 +277,7 @@ Module modNLS
 
         '----------------------------------------Language settings for Options screen and Word language macro-------'
 
-        lstrBerichtwirderzeugt = modTools.getString(strPrefLang, "lstrReport", "Bericht wird erzeugt...", modTools.prefLangFile)
+        lstrBerichtwirderzeugt = modTools.getString(strPrefLang, "lstrBerichtwirderzeugt", "Bericht wird erzeugt...", modTools.prefLangFile)
         lstrAppend_Pictures = modTools.getString(strPrefLang, "lstrAppend_Pictures", "Zeichnungen als Bild anhängen", modTools.prefLangFile)
         lstrLBGenTol = modTools.getString(strPrefLang, "lstrLBGenTol", "Allgemeintoleranz setzen", modTools.prefLangFile)
         lstrLBReport_Settings = modTools.getString(strPrefLang, "lstrLBReport_Settings", "Einstellungen für den Bericht", modTools.prefLangFile)

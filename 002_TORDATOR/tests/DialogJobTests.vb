@@ -41,6 +41,12 @@ Public Class DialogJobTests
         Assert.Equal({"1;1;;D1@Skizze1@Teil", "2;2;X;D2@Skizze1@Teil", "3;3;;D3@Skizze1@Teil"}, Rows(list))
         Assert.Equal(New System.Drawing.Point(40, 30), list.Location)
 
+        ' Ohne gewählte Zeile zeigen und löschen die Menüpunkte nichts.
+        Assert.Empty(list.tabflags.SelectedItems)
+        list.AnzeigenToolStripMenuItem.PerformClick()
+        list.LöschenToolStripMenuItem.PerformClick()
+        Assert.Equal({"1;1;;D1@Skizze1@Teil", "2;2;X;D2@Skizze1@Teil", "3;3;;D3@Skizze1@Teil"}, Rows(list))
+
         ' Kontextmenü: Marke 2 an D4 hängen, Marke 1 zeigen, Marke 3 löschen.
         SelectDim("D4@Skizze1@Teil")
         list.tabflags.FocusedItem = list.tabflags.Items(1)
@@ -86,6 +92,16 @@ Public Class DialogJobTests
             Assert.Equal({"TORDATOR"}, closer.Seen)
         End Using
         Assert.Equal("Funktion|D1@Skizze1@Teil|A||Ansicht1|1", GetProp(Doc, "1"))
+        list.Close()
+
+        ' Auf einer Zeichnung ohne Marken hat die leere Liste keine fokussierte Zeile; Anhängen hängt nichts an.
+        TestHost.Start("flags.drw").anFlags()
+        list = System.Windows.Forms.Application.OpenForms.OfType(Of frmFlagList)().Last()
+        SelectDim("D4@Skizze1@Teil")
+        Assert.Null(list.tabflags.FocusedItem)
+        list.MarkeAnSelektierterBemassungHängenToolStripMenuItem.PerformClick()
+        Assert.Empty(list.tabflags.Items)
+        Assert.Equal("", GetProp(Doc, "1"))
         list.Close()
     End Sub
 
@@ -142,6 +158,20 @@ Public Class DialogJobTests
         Assert.Equal({"2", "7", "3", "150", "Prüf"}, {prefExcelPosX, prefExcelPosY, prefLineOffset, prefDPI, prefFlagC.name})
         Assert.Equal({"C:\qdas", "teil"}, {pref_QDAS_Dir, pref_QDAS_name})
         Assert.Equal("Benennung", qdas_Teilebezeichnung)
+
+        ' Ohne offenes Dokument wird alles gespeichert, auch mit beiden Toleranztabellen aus.
+        theApp = New LanroLio.LanroLio()
+        Using New DialogCloser(Sub(f)
+                                   Dim p = DirectCast(f, frmPrefs)
+                                   p.activeTolTable.Checked = False
+                                   p.activeUserTolTable.Checked = False
+                                   p.txt_DPI.Text = "200"
+                                   p.txtLabelName(2).Text = "Prüf2"
+                                   p.btnOk.PerformClick()
+                               End Sub)
+            tool.anOptions()
+        End Using
+        Assert.Equal({"200", "DIN ISO 2768-1 m", "", "Prüf2"}, {Ini("General", "Tiff_DPI"), Ini("General", "GenTolerance"), Ini("General", "userTolTable"), Ini("FlagC", "name")})
     End Sub
 
     <Fact>
@@ -157,6 +187,21 @@ Public Class DialogJobTests
             Assert.Equal({"TORDATOR"}, closer.Seen)
         End Using
         Assert.Equal("", p.txtexcel_row.Text)
+
+        ' Der Tipp am Excel-Versatz wird, wenn er sich malt, mit dem Bild selbst gezeichnet.
+        Dim tip = DirectCast(GetType(frmPrefs).GetProperty("ToolTip1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), System.Windows.Forms.ToolTip)
+        Dim drawn = 0
+        AddHandler tip.Draw, Sub() drawn += 1
+        p.TabControl1.SelectedTab = p.TabControl1.TabPages.Cast(Of System.Windows.Forms.TabPage)().First(Function(t) t.Contains(p.txtExcelPosX))
+        p.Show()
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseHover", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.txtExcelPosX, {EventArgs.Empty})
+        For i = 1 To 50
+            If drawn > 0 Then Exit For
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+        Assert.True(drawn > 0)
+        p.Close()
     End Sub
 
     <Fact>
@@ -222,6 +267,18 @@ Public Class DialogJobTests
         Assert.True(prefPicture)
         Assert.Equal(1, Value_Report_Tiffs)
         Assert.Equal("Blatt2", vSheetNames(0))
+
+        ' Acht Blätter: jedes Kästchen liegt über der Schaltfläche; allein das dritte gewählt gibt Bilder.
+        vSheetNames = Enumerable.Range(1, 8).Select(Function(n) "Blatt" & n).ToArray()
+        Value_Report_Tiffs = 0
+        f = New frm_Sheets()
+        f.Show()
+        Assert.True(f.Check1(7).Bottom <= f.cmd_crReport.Top And f.cmd_crReport.Bottom <= f.ClientSize.Height, f.Check1(7).Bounds.ToString() & " " & f.cmd_crReport.Bounds.ToString() & " " & f.ClientSize.ToString())
+        f.Check1(2).Checked = True
+        f.cmd_crReport.PerformClick()
+        Assert.True(prefPicture)
+        Assert.Equal(1, Value_Report_Tiffs)
+        Assert.Equal("Blatt3", vSheetNames(0))
     End Sub
 
     <Fact>
@@ -268,6 +325,12 @@ Public Class DialogJobTests
         f.btn_qdas_path.PerformClick()
         Assert.Equal(Global.TORDATOR.My.Resources.QDAS_lbl_error_no_filename, f.lbl_error.Text)
         Assert.True(f.lbl_error.Visible And Not f.IsDisposed)
+
+        ' Ohne offenes Dokument bleibt der Name im Feld, wenn er aus dem Titel kommen soll.
+        theApp = New LanroLio.LanroLio()
+        f.txt_qdas_name.Text = "teil"
+        f.qdas_file_name.Checked = True
+        Assert.Equal("teil", f.txt_qdas_name.Text)
         f.Close()
     End Sub
 End Class

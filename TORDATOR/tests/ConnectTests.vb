@@ -1,4 +1,4 @@
-' Jobs 1 and 2: register/unregister, load (settings, language, licence check), and the ini and registry functions.
+' Register/unregister, load (settings, language, licence check), and the ini and registry functions.
 Public Class ConnectTests
     ' Pfad des Schlüssels name unter root (ohne den Pfad im Test zu nennen), sonst Nothing.
     Private Shared Function FindKey(root As Microsoft.Win32.RegistryKey, name As String, Optional path As String = "") As String

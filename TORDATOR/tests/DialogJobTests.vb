@@ -1,6 +1,6 @@
-' Jobs 11, 12, 13, 15, 16 and 17 and the report page's sheet and Q-DAS dialogs: each dialog opened as its callback
-' opens it, on tests/data/flags.drw in the CAD stand-in and an installed copy of the home folder. A modal dialog is
-' driven from a DialogCloser timer, a modeless one directly.
+' Flag list, general tolerance, settings, help, info and support, and the report page's sheet and Q-DAS dialogs:
+' each dialog opened as its callback opens it, on tests/data/flags.drw in the CAD stand-in and an installed copy of the
+' home folder. A modal dialog is driven from a DialogCloser timer, a modeless one directly.
 Public Class DialogJobTests
     Private Shared ReadOnly Property Doc As DrawingDoc
         Get

@@ -1,5 +1,6 @@
-' Jobs 3 to 7, 10, 14, 18 and 19: the flag jobs, run through ReportTool on tests/data/flags.drw (or oldflags.drw) in the
-' CAD stand-in, each result read back from the saved drawing.
+' The flag callbacks (create, insert, delete, enum, auto, show dimension, hide, update blocks) and the flag converter,
+' run through ReportTool on tests/data/flags.drw (or oldflags.drw) in the CAD stand-in, each result read back from the
+' saved drawing.
 Public Class FlagJobTests
     Private Shared ReadOnly Property Doc As DrawingDoc
         Get

@@ -1,4 +1,4 @@
-' Jobs 8 and 9: anReport with the file format "word" (PMHReport: Excel simple, with cover, without cover, in the drawing,
+' anReport with the file format "word" (PMHReport: Excel simple, with cover, without cover, in the drawing,
 ' Q-DAS) and "excel" (PMHReportExcel: Lieferant/Dorlerix), on tests/data/report.drw; the written files are read back.
 Public Class ReportJobTests
     Implements IDisposable

@@ -37,9 +37,8 @@ Public Class FlagConverter
             Try
                 If GetProp(oDoc, CStr(i)) <> "" Then
                     Dim vals As String() = Split(GetProp(oDoc, CStr(i)), "|")
-                    Dim type As String = vals(0)
                     Dim flag As New Flag
-                    flag.flagType = type
+                    flag.flagType = vals(0)
                     flag.dimName = vals(1)
                     flag.id = i
                     flags.Add(flag)

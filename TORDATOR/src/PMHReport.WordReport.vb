@@ -45,8 +45,8 @@ Partial Public Class PMHReport
         sArtNr = GetFileNameNoExt(sPathName)
         If prefIdentProp <> "" Then sArtNr = oDoc.GetCustomInfoValue("", prefIdentProp)
         If prefVersionProp <> "" Then sArtBez = oDoc.GetCustomInfoValue("", prefVersionProp)
-        If exitsDocVar("ArtNr", oWordDoc) Then oWordDoc.Variables("ArtNr").Value = sArtNr
-        If exitsDocVar("ArtBez", oWordDoc) Then oWordDoc.Variables("ArtBez").Value = sArtBez
+        If existsDocVar("ArtNr", oWordDoc) Then oWordDoc.Variables("ArtNr").Value = sArtNr
+        If existsDocVar("ArtBez", oWordDoc) Then oWordDoc.Variables("ArtBez").Value = sArtBez
         oWordDoc.Fields.Update()
 
         ' Tabelle: leer = erste, Zahl = Index, sonst der Tabellentitel.

@@ -16,7 +16,7 @@ Imports VB = Microsoft.VisualBasic
 	Public Sub readTolTable(ByRef fileName As String)
 		On Error GoTo L0
 		
-		Dim liRow As Object
+		Dim lFields As Object
 		Dim liCol As Short
 		Dim lstrLine As String
 		Dim liRowTT As Short
@@ -29,11 +29,11 @@ Imports VB = Microsoft.VisualBasic
 		While (Not tsUserTol.AtEndOfStream)
 			
 			lstrLine = tsUserTol.ReadLine()
-			liRow = VB.Split(lstrLine, ";")
+			lFields = VB.Split(lstrLine, ";")
 			' Each line fills one table row from column 0. A file with more rows or fields than
 			' the table holds raises an error, and reading stops there.
-			For liCol = 0 To VB.UBound(liRow)
-				usrTol(liRowTT, liCol) = CStr(liRow(liCol))
+			For liCol = 0 To VB.UBound(lFields)
+				usrTol(liRowTT, liCol) = CStr(lFields(liCol))
 			Next 
 			
 			liRowTT = liRowTT + 1
@@ -93,7 +93,7 @@ L0:
 		On Error GoTo L0
 		
 		Dim liCol As Short
-		Dim lfCol As Double
+		Dim lfLow As Double
 		Dim lfUp As Double
 		
 		getCol = -1
@@ -102,9 +102,9 @@ L0:
 		' included, so 6 matches "3-6" but 3 does not. An empty header cell raises an error, which
 		' gives -1.
 		For liCol = 2 To UBound(usrTol, 2)
-			lfCol = CDbl(VB.Split(usrTol(0, liCol), "-")(0))
+			lfLow = CDbl(VB.Split(usrTol(0, liCol), "-")(0))
 			lfUp = CDbl(VB.Split(usrTol(0, liCol), "-")(1))
-			If lfCol < nennmass And nennmass <= lfUp Then
+			If lfLow < nennmass And nennmass <= lfUp Then
 				getCol = liCol
 				Exit For
 			End If

@@ -13,7 +13,7 @@ Module modReport
     Function createReportData(ByVal oDoc As ModelDoc2, ByVal sRepType As String, ByRef bWarnings As Boolean, ByRef sWarnings As String, ByVal bCalcGenTol As Boolean, ByVal bCalcTol As Boolean, ByVal genTolDin As String, Optional ByVal bDesc As Boolean = False, Optional ByVal frmMessage As frmMessage = Nothing) As String(,)
 
 
-        trcMsg("Starte Reporterzeugung (SWX " & CType(theApp, ILanroLio).RevisionNumber() & ") ...")
+        trcMsg("Starte Reporterzeugung (SWX " & theApp.RevisionNumber() & ") ...")
 
         If frmMessage IsNot Nothing Then
             frmMessage.Label1.Text = lstrBerichtwirderzeugt
@@ -51,11 +51,11 @@ Module modReport
         Dim sDimPrefix As String
         Dim sDimValue As String
         Dim sDimSuffix As String
-        Dim dblMaxChamfer, dblMinChamfer, dblAngle As Double
+        Dim dblMaxChamfer, dblMinEdge, dblAngle As Double
         Dim LetterLeft, LetterTop As String
         Dim strDataArray() As String
         Dim strConfigName As String
-        Dim strViewName As String
+        Dim strTool As String
         Dim strConfName() As String
         ReDim strConfName(0)
 
@@ -115,13 +115,13 @@ Module modReport
                     Else
                         bFirstEmpty = False
                         ' Fields: 0 marker name, 1 dimension name or "#text" or "STANDALONE", 2
-                        ' strViewName (default "A"), 3 configuration, 4 view used for the lookup,
+                        ' strTool (default "A"), 3 configuration, 4 view used for the lookup,
                         ' 5 number shown on the report (defaults to the marker number).
                         strDataArray = Split(GetProp(oDoc, CStr(Flag)), "|")
                         FlagName = strDataArray(0)
-                        strViewName = "A"
+                        strTool = "A"
                         If UBound(strDataArray) >= 2 Then
-                            strViewName = strDataArray(2)
+                            strTool = strDataArray(2)
                         End If
                         If UBound(strDataArray) >= 3 Then
                             strConfigName = strDataArray(3)
@@ -217,12 +217,12 @@ Module modReport
                                 trcMsg("toUnit: " & toUnit)
                                 Dim vTolVals As Object
                                 vTolVals = dimen.GetToleranceValues
-                                Dim newValue As String
-                                Dim dimIndex As String
+                                Dim sOrigPrefix As String
+                                Dim sOrigSuffix As String
                                 ' Prefix and suffix are read before the fit edit so the second
                                 ' EditDimensionProperties2 call can write them back.
-                                dimIndex = dimPos.GetText(swDimensionTextSuffix)
-                                newValue = dimPos.GetText(swDimensionTextPrefix)
+                                sOrigSuffix = dimPos.GetText(swDimensionTextSuffix)
+                                sOrigPrefix = dimPos.GetText(swDimensionTextPrefix)
                                 Dim tolType As DimensionTolerance
                                 tolType = dimen.Tolerance
                                 If tolType.Type = swTolFIT Then
@@ -232,11 +232,11 @@ Module modReport
                                     ' deviations. They are read into vTolVals, and the dimension
                                     ' is then switched back to plain fit with its prefix and
                                     ' suffix restored. The first call passes an empty suffix; only
-                                    ' the second puts dimIndex back.
-                                    oDoc.EditDimensionProperties2(swTolFITWITHTOL, 0, 0, tolType.GetHoleFitValue(), tolType.GetShaftFitValue(), True, 9, 2, True, 12, 12, newValue, "", True, "", "", False)
+                                    ' the second puts sOrigSuffix back.
+                                    oDoc.EditDimensionProperties2(swTolFITWITHTOL, 0, 0, tolType.GetHoleFitValue(), tolType.GetShaftFitValue(), True, 9, 2, True, 12, 12, sOrigPrefix, "", True, "", "", False)
                                     vTolVals(0) = tolType.GetMinValue()
                                     vTolVals(1) = (tolType.GetMaxValue())
-                                    oDoc.EditDimensionProperties2(swTolFIT, 0, 0, tolType.GetHoleFitValue(), tolType.GetShaftFitValue(), True, 9, 2, True, 12, 12, newValue, dimIndex, True, "", "", False)
+                                    oDoc.EditDimensionProperties2(swTolFIT, 0, 0, tolType.GetHoleFitValue(), tolType.GetShaftFitValue(), True, 9, 2, True, 12, 12, sOrigPrefix, sOrigSuffix, True, "", "", False)
                                 End If
 
                                 ' Document-level precision, used when the dimension's own primary
@@ -276,7 +276,7 @@ Module modReport
                                         ' Value for the configuration stored with the marker. If
                                         ' that call throws, the value of the active configuration
                                         ' is used.
-                                        checkValue = dimen.GetSystemValue3(swSpecifyConfiguration, CType(strConfName(0), Object))
+                                        checkValue = dimen.GetSystemValue3(swSpecifyConfiguration, strConfName(0))
                                         trcMsg("GetSystemValue3: " & checkValue)
                                     Catch ex As Exception
                                         trcMsg("Fehler beim Bemassungswert bestimmen (GetSystemValue3): " & ex.Message)
@@ -299,13 +299,13 @@ Module modReport
 
                                 ' Example: 0.0125 m to mm with pref 2 gives "12.5", formatted with
                                 ' the current culture.
-                                sNominalValue = Round(convert(CType(checkValue, Double), toUnit), pref).ToString
+                                sNominalValue = Round(convert(checkValue, toUnit), pref).ToString
                                 ' A numeric prefix is overridden text. It is read as mm and stored
                                 ' in metres (e.g. "25" → 0.025), and the dimension is flagged for
                                 ' manual checking.
                                 If IsNumeric(dimPos.GetText(swDimensionTextPrefix)) Then
-                                    minValue = CType(dimPos.GetText(swDimensionTextPrefix) / 1000, Double)
-                                    numValue = CType(dimPos.GetText(swDimensionTextPrefix) / 1000, Double)
+                                    minValue = dimPos.GetText(swDimensionTextPrefix) / 1000
+                                    numValue = dimPos.GetText(swDimensionTextPrefix) / 1000
 
                                     bWarnings = True
                                     sWarnings = sWarnings & My.Resources.Warning_msg_check & vbNewLine & "    " & CType(Flag, String) & ":  " & dimen.FullName & vbNewLine & My.Resources.Warning_msg_manuel & vbNewLine & vbNewLine
@@ -317,8 +317,8 @@ Module modReport
                                         ' Angles between 90° and 180° are replaced by their
                                         ' supplement so the cosine stays positive, e.g. 135° →
                                         ' 45°.
-                                        If dblAngle > 1.570796326794895 And dblAngle < 3.14159265358979 Then
-                                            dblAngle = 3.14159265358979 - dblAngle
+                                        If dblAngle > modTools.PI / 2 And dblAngle < modTools.PI Then
+                                            dblAngle = modTools.PI - dblAngle
                                         End If
                                         ' Projected chamfer length, rounded to 6 decimals in
                                         ' metres. Example: 0.002 × cos 45° = 0.0014142 → 0.001414.
@@ -456,7 +456,7 @@ Module modReport
                                     End If
                                     If dimPos.GetType = swAngularDimension Then
                                         'need mininum edge
-                                        dblMinChamfer = getMinEdge(dimPos)
+                                        dblMinEdge = getMinEdge(dimPos)
 
 
                                     End If
@@ -476,7 +476,7 @@ Module modReport
                                     Dim genTolNear As Double
                                     If dimPos.GetType = swAngularDimension Then
                                         ' The lookup takes mm: 0.0125 m → 12.5.
-                                        genTolNear = dblMinChamfer * 1000
+                                        genTolNear = dblMinEdge * 1000
                                     Else
                                         genTolNear = minValue * 1000
                                     End If
@@ -485,14 +485,14 @@ Module modReport
                                     Dim genTolValue_toUnit As Double
                                     ' The result is already in mm or degrees; -1 marks a nominal
                                     ' value outside the table.
-                                    genTolValue = getGenTolFactor(genTolNear, genTolClass, sGenTol, genTolDin, strViewName)
+                                    genTolValue = getGenTolFactor(genTolNear, genTolClass, sGenTol, genTolDin, strTool)
                                     If toUnit = "deg" Then
                                         genTolValue_toUnit = genTolValue / 180 * 3.1415926
                                     ElseIf toUnit = "mm" Then
                                         genTolValue_toUnit = genTolValue / 1000
                                     End If
 
-                                    trcMsg("Nennmaß: " & CType(genTolNear, String) & "  " & sGenTol & "(" & CType(genTolNear, String) & "," & genTolClass & "," & strViewName & ") -> " & CType(genTolValue, String) & toUnit)
+                                    trcMsg("Nennmaß: " & CType(genTolNear, String) & "  " & sGenTol & "(" & CType(genTolNear, String) & "," & genTolClass & "," & strTool & ") -> " & CType(genTolValue, String) & toUnit)
                                     ' Keeps a general tolerance from rounding to zero, e.g.
                                     ' Round(0.1, 0) = 0.
                                     If tolpref = 0 Then tolpref = 2
@@ -516,10 +516,10 @@ Module modReport
                                         sMinToleranceText = ""
                                         sMaxToleranceText = ""
                                     End If
-                                    ' For DIN ISO 16901 the strViewName field is appended to the
+                                    ' For DIN ISO 16901 the strTool field is appended to the
                                     ' range. Angles get a warning that class m is applied.
                                     If Left(genTolDin, 13) = "DIN ISO 16901" Then
-                                        sNominalText = sNominalText & " " & strViewName
+                                        sNominalText = sNominalText & " " & strTool
                                         If toUnit = "deg" Then
                                             bWarnings = True
                                             sWarnings = sWarnings & "For DIN ISO 16901 angle tolerances are not defined." & vbNewLine & "DIN ISO 2768-1 m will be used instead:" & vbNewLine & (CType(Flag, String)) & ":  " & dimen.FullName & vbNewLine & vbNewLine

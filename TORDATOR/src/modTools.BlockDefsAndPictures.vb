@@ -19,21 +19,19 @@ Partial Module modTools
     ''' </summary>
     Public Sub checkBlockDefsAndInsert(ByVal oDrw As ModelDoc2)
         Dim retBool As Boolean
-        Dim Postion(2) As Double
+        Dim Position(2) As Double
         Dim swCompArray As Object
         Dim swComp As SketchBlockInstance
         Dim swMathPoint As MathPoint
-        Dim Point As Object
         Dim swBlockDef As SketchBlockDefinition
 
 
         Try
-            Postion(0) = 0.0# : Postion(1) = 0.0# : Postion(2) = 0.0#
+            Position(0) = 0.0# : Position(1) = 0.0# : Position(2) = 0.0#
             trcMsg("in checkBlockDefsAndInsert ")
-            Point = Postion
-            ' CreatePoint takes the three-element array as an Object. All blocks are inserted at
+            ' CreatePoint takes the three-element array. All blocks are inserted at
             ' the origin because the instance is deleted right away.
-            swMathPoint = theApp.GetMathUtility.CreatePoint(Point)
+            swMathPoint = theApp.GetMathUtility.CreatePoint(Position)
 
             Try
                 trcMsg("### FlagA " & getFlagDefFile(prefFlagA.name, 0))

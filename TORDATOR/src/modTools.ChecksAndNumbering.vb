@@ -12,12 +12,12 @@ Partial Module modTools
     Sub deleteUnused()
         On Error GoTo vberror
         trcMsg("deleteUnused() begin")
-        Dim count As String
+        Dim dimName As String
 
         Dim i As Short
         Dim i2 As Short
-        Dim pos() As String
-        Dim att As String
+        Dim propFields() As String
+        Dim viewName As String
         Dim sketchblockdef As SketchBlockDefinition
         Dim sketchBlockInst As SketchBlockInstance
 
@@ -35,14 +35,14 @@ Partial Module modTools
                     For i2 = 0 To UBound(instArr)
                         sketchBlockInst = instArr(i2)
                         If sketchBlockInst.GetAttributeValue("count") <> "" Then
-                            pos = Split(GetProp(theApp.ActiveDoc, sketchBlockInst.GetAttributeValue("count")), "|")
-                            count = pos(1)
-                            If UBound(pos) >= 4 Then
-                                att = pos(4)
+                            propFields = Split(GetProp(theApp.ActiveDoc, sketchBlockInst.GetAttributeValue("count")), "|")
+                            dimName = propFields(1)
+                            If UBound(propFields) >= 4 Then
+                                viewName = propFields(4)
                             Else
-                                att = ""
+                                viewName = ""
                             End If
-                            If getDispDim(theApp.ActiveDoc, count, att) Is Nothing And Left(pos(1), 1) <> "#" And count <> "STANDALONE" Then
+                            If getDispDim(theApp.ActiveDoc, dimName, viewName) Is Nothing And Left(propFields(1), 1) <> "#" And dimName <> "STANDALONE" Then
                                 deleteFlag(sketchBlockInst.GetAttributeValue("count"))
                             End If
                         End If
@@ -124,13 +124,13 @@ vbError:
 
 
     ' --------------------------------------------------------------------------------
-    Function exitsDocVar(ByVal name As String, ByRef doc As Object) As Boolean
+    Function existsDocVar(ByVal name As String, ByRef doc As Object) As Boolean
         'Variable die ausgelesen werden. Sollten auch in der SW-Datei vorhanden sein
         Dim elm
-        exitsDocVar = False
+        existsDocVar = False
         For Each elm In doc.Variables
             If LCase(elm.name) = LCase(name) Then
-                exitsDocVar = True
+                existsDocVar = True
             End If
         Next
 

@@ -37,7 +37,6 @@ Partial Module modTools
         Dim tFlag As modTools.tFlag
 
         Dim swRelationMgr As SketchRelationManager
-        Dim swModel As ModelDoc2
 
 
         If Not theFileSys.FileExists(getFlagDefFile(flagType, angle)) Then
@@ -66,10 +65,7 @@ Partial Module modTools
             pt(1) = y * factor 'blY
             pt(2) = 0#
 
-            Dim pt2 As Object
-
-            pt2 = pt
-            swPos = theApp.GetMathUtility.CreatePoint(pt2)
+            swPos = theApp.GetMathUtility.CreatePoint(pt)
 
 
             ' Flag komplex oder einfach?
@@ -122,21 +118,17 @@ Partial Module modTools
                 ' Flaggen nach den ents ausrichten...
 
 
-                swModel = swDoc
                 ' Both block instances must contain an arc named Kreisbogen1; the relation below
                 ' links these two arcs.
-                ent = getObj(swModel, "Kreisbogen1/" & (swSketchblock.Name), "SKETCHSEGMENT")
-                swDoc = swModel
+                ent = getObj(swDoc, "Kreisbogen1/" & (swSketchblock.Name), "SKETCHSEGMENT")
 
-                swModel = swDoc
-                ent2 = getObj(swModel, "Kreisbogen1/" & (swSketchblockSh.Name), "SKETCHSEGMENT")
-                swDoc = swModel
+                ent2 = getObj(swDoc, "Kreisbogen1/" & (swSketchblockSh.Name), "SKETCHSEGMENT")
 
                 ents(0) = ent
                 ents(1) = ent2
 
 
-                swRelationMgr.AddRelation(ents, 10)
+                swRelationMgr.AddRelation(ents, swConstraintType_e.swConstraintType_CONCENTRIC)
 
             Else
                 ' lws notes hier im blockdefinition file

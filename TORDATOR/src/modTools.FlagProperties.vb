@@ -92,9 +92,9 @@ Partial Module modTools
     ''' </summary>
     Public Sub SetProp(ByVal oDoc As LanroLio.ModelDoc2, ByVal sPropName As String, ByVal sPropValue As String)
         oDoc = theApp.ActiveDoc
-        ' AddCustomInfo3 only creates the property, with 30 as the text type. The assignment on
+        ' AddCustomInfo3 only creates the property, as a text property. The assignment on
         ' the next line then sets the value, whether the property is new or already existed.
-        oDoc.AddCustomInfo3("", "FLAG_" & sPropName, 30, sPropValue)
+        oDoc.AddCustomInfo3("", "FLAG_" & sPropName, SwConst.swCustomInfoType_e.swCustomInfoText, sPropValue)
         oDoc.CustomInfo2("", "FLAG_" & sPropName) = sPropValue
     End Sub
 
@@ -198,9 +198,9 @@ Partial Module modTools
 
     Public Sub deleteFlag(ByRef Id As String)
         On Error GoTo L0
-        Dim dimName As String
+        Dim viewName As String
         Dim i, j As Short
-        Dim sDimName() As String
+        Dim propFields() As String
         Dim szProp As String
         Dim swSketchBlockDefinition As SketchBlockDefinition
         Dim swSketchBlockInstance As SketchBlockInstance
@@ -221,12 +221,12 @@ Partial Module modTools
                         ' A flag can be placed more than once. Every block instance whose "count"
                         ' attribute equals Id is selected, appending to the selection.
                         If (swSketchBlockInstance.GetAttributeValue("count")) = Id Then
-                            sDimName = Split(GetProp(theApp.ActiveDoc, swSketchBlockInstance.GetAttributeValue("count")), "|")
-                            szProp = sDimName(1)
-                            If UBound(sDimName) >= 4 Then
-                                dimName = sDimName(4)
+                            propFields = Split(GetProp(theApp.ActiveDoc, swSketchBlockInstance.GetAttributeValue("count")), "|")
+                            szProp = propFields(1)
+                            If UBound(propFields) >= 4 Then
+                                viewName = propFields(4)
                             Else
-                                dimName = ""
+                                viewName = ""
                             End If
                             swSketchBlockInstance.Select(True)
                         End If
@@ -246,9 +246,9 @@ L0:
 
     Public Sub selectFlag(ByRef Id As String, ByRef selectDim As Boolean, ByRef append As Boolean)
         On Error GoTo L0
-        Dim dimName As String
+        Dim viewName As String
         Dim i, j As Short
-        Dim sDimName() As String
+        Dim propFields() As String
         Dim szProp As String
         Dim swSketchBlockDefinition As SketchBlockDefinition
         Dim swSketchBlockInstance As SketchBlockInstance
@@ -279,23 +279,23 @@ L0:
                     For j = 0 To UBound(vSktBlkInst)
                         swSketchBlockInstance = vSktBlkInst(j)
                         If (swSketchBlockInstance.GetAttributeValue("count")) = Id Then
-                            sDimName = Split(GetProp(theApp.ActiveDoc, swSketchBlockInstance.GetAttributeValue("count")), "|")
-                            szProp = sDimName(1)
+                            propFields = Split(GetProp(theApp.ActiveDoc, swSketchBlockInstance.GetAttributeValue("count")), "|")
+                            szProp = propFields(1)
                             ' STANDALONE flags and flags whose field 1 starts with "#" have no
                             ' linked dimension. selectDim is ByRef, so this also changes the
                             ' caller's variable.
                             If (szProp = "STANDALONE" Or Left(szProp, 1) = "#") Then selectDim = False
-                            If UBound(sDimName) >= 4 Then
-                                dimName = sDimName(4)
+                            If UBound(propFields) >= 4 Then
+                                viewName = propFields(4)
                             Else
-                                dimName = ""
+                                viewName = ""
                             End If
                             ' Only the first dimension found is selected, even when several block
                             ' instances match.
                             If selectDim And dimSel = 0 Then
                                 ' Field 4 is passed as the view filter. getDispDim may switch
                                 ' sheets while it searches.
-                                oDispDim = getDispDim(theApp.ActiveDoc, szProp, dimName)
+                                oDispDim = getDispDim(theApp.ActiveDoc, szProp, viewName)
                                 If Not oDispDim Is Nothing Then
                                     dimSel = 1
                                     swModel = theApp.ActiveDoc
@@ -330,16 +330,16 @@ L0:
     Function existsDim(ByRef Id As String) As String
         On Error GoTo L0
         Dim szProp As String
-        Dim dimName As String
+        Dim viewName As String
         trcMsg("existsDim(" & Id & ") begin")
         szProp = propText(1)
         If (szProp = "STANDALONE" Or Left(szProp, 1) = "#") Then Return ""
         If UBound(propText) >= 4 Then
-            dimName = propText(4)
+            viewName = propText(4)
         Else
-            dimName = ""
+            viewName = ""
         End If
-        If getDispDim(theApp.ActiveDoc, szProp, dimName) Is Nothing Then
+        If getDispDim(theApp.ActiveDoc, szProp, viewName) Is Nothing Then
             existsDim = "X"
         Else
             existsDim = ""

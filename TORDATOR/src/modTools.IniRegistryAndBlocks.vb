@@ -108,8 +108,8 @@ ErrHandler:
 	End Function
 	
 	Public Function getString(ByRef txtSection As String, ByRef txtKey As String, ByRef txtValue As String, ByVal txtFilename As String) As String
-        ' The buffer holds 256 characters (&H100). Longer INI values are cut off.
-        Dim strtemp As New System.Text.StringBuilder(SWP_NOCOPYBITS)
+        ' The buffer holds 256 characters. Longer INI values are cut off.
+        Dim strtemp As New System.Text.StringBuilder(256)
 		Dim lngValueLen As Integer
 		' Because it is Static, the error box appears at most once per session.
 		Static messageFlag As Integer = 1
@@ -119,7 +119,6 @@ ErrHandler:
 		' value is "".
 		If lngValueLen > 0 Then
 			getString = Left(strtemp.ToString, lngValueLen)
-			getString = getString
 		Else
 			getString = ""
 			If prefLang = "German" And messageFlag = 1 And Not lngValueLen = 0 Then
@@ -160,15 +159,14 @@ ErrHandler:
 	
 	Public Function GetBlockDefinition(ByRef name As String) As SketchBlockDefinition
 		Dim sname As String
-		Dim swSkBlkDef As SketchBlockDefinition
 		Dim i As Short
-		Dim swSkBlkInst As SketchBlockDefinition
+		Dim swSkBlkDef As SketchBlockDefinition
 		
 		Dim vBlkDef As Object = theApp.ActiveDoc.SketchManager.GetSketchBlockDefinitions
 		GetBlockDefinition = Nothing
 		If Not IsNothing(vBlkDef) Then
             For i = 0 To UBound(vBlkDef)
-                swSkBlkInst = vBlkDef(i)
+                swSkBlkDef = vBlkDef(i)
                 ' A name whose extension-less form is only one character or empty is used whole.
                 If Len(GetFileNameNoExt(name)) > 1 Then
                     sname = LCase(GetFileNameNoExt(name))
@@ -177,9 +175,9 @@ ErrHandler:
                 End If
                 ' First prefix match wins, so "Flag" also matches "Flag10". The order of
                 ' GetSketchBlockDefinitions decides which one is returned.
-                If (VB.Left(LCase(swSkBlkInst.GetFeature.Name), Len(sname)) = LCase(sname)) Then
-                    GetBlockDefinition = swSkBlkInst
-                    trcMsg("GetBlockDefinition gefunden: " & LCase(swSkBlkInst.GetFeature.Name) & " (" & name & ")")
+                If (VB.Left(LCase(swSkBlkDef.GetFeature.Name), Len(sname)) = LCase(sname)) Then
+                    GetBlockDefinition = swSkBlkDef
+                    trcMsg("GetBlockDefinition gefunden: " & LCase(swSkBlkDef.GetFeature.Name) & " (" & name & ")")
                     Exit Function
                 End If
             Next i
@@ -237,7 +235,7 @@ ErrHandler:
         Dim tmpVal As String                                       ' Tempory Storage For A Registry Key Value
         Dim KeyValSize As Integer                                  ' Size Of Registry Key Variable
 
-        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, &H20019, hKey) ' Open Registry Key
+        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, KEY_READ, hKey) ' Open Registry Key
 
         If rc <> 0 Then GoTo GetKeyError
 
@@ -289,7 +287,7 @@ GetKeyError: ' Cleanup After An Error Has Occured...
 		Dim swDimension As LanroLio.DisplayDimension
 		Dim swDatumTag As LanroLio.DatumTag
 		Dim swLine As String
-		Dim abstand As String
+		Dim refText As String
         Dim swGTol As LanroLio.Gtol
         Dim swNote As LanroLio.Note
         Dim swSF As LanroLio.SFSymbol
@@ -333,10 +331,10 @@ GetKeyError: ' Cleanup After An Error Has Occured...
 					' Surface-finish text slots are grouped as 5+2, 6+3+4 and 1+7. Non-empty
 					' groups are joined by "*     " unless prefSFSymLine is "true", which forces a
 					' single space.
-					t1 = LTrim((CStr(swSF.GetText(5)) & "  " & CStr(swSF.GetText(2))))
-					t2 = CStr(swSF.GetText(6)) & "  " & CStr(swSF.GetText(3)) & "  " & CStr(swSF.GetText(4))
+					t1 = LTrim((swSF.GetText(5) & "  " & swSF.GetText(2)))
+					t2 = swSF.GetText(6) & "  " & swSF.GetText(3) & "  " & swSF.GetText(4)
 					t2 = LTrim(t2)
-					t3 = LTrim((CStr(swSF.GetText(1)) & "  " & CStr(swSF.GetText(7))))
+					t3 = LTrim((swSF.GetText(1) & "  " & swSF.GetText(7)))
 					t4 = "Ob.Fl. "
 					If Trim(CStr(t1)) <> "" Then
 						t4 = t4 & t1
@@ -367,18 +365,18 @@ GetKeyError: ' Cleanup After An Error Has Occured...
 					swGTol = swAnno.GetSpecificAnnotation
 					' The string starts with "┴". Each GTol text is mapped through getGTolSymbol
 					' and followed by a space.
-					abstand = "┴"
+					refText = "┴"
 					For i = 0 To swGTol.GetTextCount - 1
-						abstand = abstand & getGTolSymbol(swGTol.GetTextAtIndex(i)) & " "
+						refText = refText & getGTolSymbol(swGTol.GetTextAtIndex(i)) & " "
 					Next
-					attribs = flagType & "|#" & abstand & "|*|*|*|" & sPos
+					attribs = flagType & "|#" & refText & "|*|*|*|" & sPos
 					prepareProp = attribs
 					Exit Function
 				End If
 				If swAnno.GetType = swAnnotationType_e.swDatumTag Then
 					swDatumTag = swAnno.GetSpecificAnnotation
-					abstand = "BezSy " & swDatumTag.GetLabel
-					attribs = flagType & "|#" & abstand & "|*|*|*|" & sPos
+					refText = "BezSy " & swDatumTag.GetLabel
+					attribs = flagType & "|#" & refText & "|*|*|*|" & sPos
 					prepareProp = attribs
 					Exit Function
 				End If

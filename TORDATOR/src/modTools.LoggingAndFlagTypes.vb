@@ -11,7 +11,7 @@ Partial Module modTools
     ''' </summary>
     Public Function getMinEdge(ByRef dispDim As DisplayDimension) As Double
 
-        Dim e1 As Edge, e2 As Edge, l, d As Double, note As SketchLine, p1, p2 As SketchPoint
+        Dim e1 As Edge, e2 As Edge, l, d As Double, skLine As SketchLine, p1, p2 As SketchPoint
         Dim swAnn As Annotation
         Dim vEdgeArray As Object, vEntityTypeArray As Object
         Dim deltaX, deltaY
@@ -33,10 +33,10 @@ Partial Module modTools
             ' two end points.
             If vEntityTypeArray(0) = 1 Then
                 e1 = vEdgeArray(0)
-                Dim penis = e1.GetCurveParams()
-                deltaX = penis(3) - penis(0)
-                deltaY = penis(4) - penis(1)
-                deltaZ = penis(5) - penis(2)
+                Dim curveParams = e1.GetCurveParams()
+                deltaX = curveParams(3) - curveParams(0)
+                deltaY = curveParams(4) - curveParams(1)
+                deltaZ = curveParams(5) - curveParams(2)
                 ' The length is in model units, logged times 1000. Example: deltas 0.03, 0.04, 0
                 ' give l = 0.05, logged as 50.
                 l = Math.Sqrt(deltaX * deltaX + deltaY * deltaY + deltaZ * deltaZ)
@@ -45,9 +45,9 @@ Partial Module modTools
                 trcMsg(VB6.Format(deltaX * 1000, "0.000") & " " & VB6.Format(deltaY * 1000, "0.000") & " " & VB6.Format(deltaZ * 1000, "0.000"))
             Else
                 If vEntityTypeArray(0) = 10 Then
-                    note = vEdgeArray(0)
-                    p1 = note.GetStartPoint2
-                    p2 = note.GetEndPoint2
+                    skLine = vEdgeArray(0)
+                    p1 = skLine.GetStartPoint2
+                    p2 = skLine.GetEndPoint2
                     deltaX = p2.X - p1.X
                     deltaY = p2.Y - p1.Y
                     deltaZ = p2.Z - p1.Z
@@ -59,10 +59,10 @@ Partial Module modTools
             End If
             If vEntityTypeArray(1) = 1 Then
                 e2 = vEdgeArray(1)
-                Dim penis = e2.GetCurveParams()
-                deltaX = penis(3) - penis(0)
-                deltaY = penis(4) - penis(1)
-                deltaZ = penis(5) - penis(2)
+                Dim curveParams = e2.GetCurveParams()
+                deltaX = curveParams(3) - curveParams(0)
+                deltaY = curveParams(4) - curveParams(1)
+                deltaZ = curveParams(5) - curveParams(2)
                 trcMsg(VB6.Format(deltaX * 1000, "0.000") & " " & VB6.Format(deltaY * 1000, "0.000") & " " & VB6.Format(deltaZ * 1000, "0.000"))
                 l = Math.Sqrt(deltaX * deltaX + deltaY * deltaY + deltaZ * deltaZ)
                 ' And binds before Or, so this is (l < d And l > 0) Or d = 0. A zero first length
@@ -72,9 +72,9 @@ Partial Module modTools
                 trcMsg("edge_len: " & d)
             Else
                 If vEntityTypeArray(1) = 10 Then
-                    note = vEdgeArray(1)
-                    p1 = note.GetStartPoint2
-                    p2 = note.GetEndPoint2
+                    skLine = vEdgeArray(1)
+                    p1 = skLine.GetStartPoint2
+                    p2 = skLine.GetEndPoint2
                     deltaX = p2.X - p1.X
                     deltaY = p2.Y - p1.Y
                     deltaZ = p2.Z - p1.Z

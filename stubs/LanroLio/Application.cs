@@ -1,9 +1,7 @@
 // Stands in for the CAD system's API: the application's document side (revision, open and active document, math, frame).
 namespace LanroLio
 {
-    public interface ILanroLio { string RevisionNumber(); }
-
-    public partial class LanroLio : ILanroLio
+    public partial class LanroLio
     {
         ModelDoc2 activeDoc;
         readonly MathUtility math = new MathUtility();

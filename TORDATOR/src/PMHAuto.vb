@@ -50,7 +50,7 @@ Public Class PMHAuto
             'Filter to accept only views
             Dim aFilters(0) As Integer
             ' Set before every Show, so the selection box keeps accepting only views.
-            aFilters(0) = 12                        'view
+            aFilters(0) = swSelectType_e.swSelDRAWINGVIEWS 'view
             sel.SetSelectionFilters(aFilters)
 
             trcMsg("propMan.show() ...")
@@ -70,20 +70,32 @@ Public Class PMHAuto
         Dim i As Integer
         trcMsg("initPage() begin")
         On Error GoTo err
-        propMan = theApp.CreatePropertyManagerPage(lstrPruefmarken, 11, Me, Errors)
+        propMan = theApp.CreatePropertyManagerPage(lstrPruefmarken,
+            swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton Or
+            swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton Or
+            swPropertyManagerPageOptions_e.swPropertyManagerOptions_CloseDialogButton, Me, Errors)
 
         'Group
-        group = propMan.AddGroupBox(0, lstrPruefmarken, 12)
+        group = propMan.AddGroupBox(0, lstrPruefmarken,
+            swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
         'Combo
-        combo = group.AddControl(1, swControlType_e.swControlType_Combobox, lstrflag_type, swControlAlign_e.swControlAlign_LeftEdge, 3, lstrTTWaehlenSieEinenTypAus)
+        combo = group.AddControl(1, swControlType_e.swControlType_Combobox, lstrflag_type, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstrTTWaehlenSieEinenTypAus)
 
-        elements = propMan.AddGroupBox(2, lstrOptions, 12)
-        bDim = elements.AddControl(3, swControlType_e.swControlType_Checkbox, lstrDimens, swControlAlign_e.swControlAlign_LeftEdge, 3, lstrDimens)
-        bInspDim = elements.AddControl(9, swControlType_e.swControlType_Checkbox, lstInspec_Dimension, swControlAlign_e.swControlAlign_LeftEdge, 3, lstInspec_Dimension)
-        bText = elements.AddControl(4, swControlType_e.swControlType_Checkbox, "Text", swControlAlign_e.swControlAlign_LeftEdge, 3, "Text")
-        bSF = elements.AddControl(5, swControlType_e.swControlType_Checkbox, lstrSurface, swControlAlign_e.swControlAlign_LeftEdge, 3, lstrSurface)
-        bGtol = elements.AddControl(6, swControlType_e.swControlType_Checkbox, lstrFrm_Pos, swControlAlign_e.swControlAlign_LeftEdge, 3, lstrFrm_Pos)
-        bDatum = elements.AddControl(7, swControlType_e.swControlType_Checkbox, lstrHint, swControlAlign_e.swControlAlign_LeftEdge, 3, lstrHint)
+        elements = propMan.AddGroupBox(2, lstrOptions,
+            swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        bDim = elements.AddControl(3, swControlType_e.swControlType_Checkbox, lstrDimens, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstrDimens)
+        bInspDim = elements.AddControl(9, swControlType_e.swControlType_Checkbox, lstInspec_Dimension, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstInspec_Dimension)
+        bText = elements.AddControl(4, swControlType_e.swControlType_Checkbox, "Text", swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, "Text")
+        bSF = elements.AddControl(5, swControlType_e.swControlType_Checkbox, lstrSurface, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstrSurface)
+        bGtol = elements.AddControl(6, swControlType_e.swControlType_Checkbox, lstrFrm_Pos, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstrFrm_Pos)
+        bDatum = elements.AddControl(7, swControlType_e.swControlType_Checkbox, lstrHint, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, lstrHint)
         bDim.Checked = True
         bInspDim.Checked = True
 
@@ -136,13 +148,15 @@ Public Class PMHAuto
             combo.AddItems(prefFlags(i).name)
         Next
         'Group Selection List Box
-        sel = group.AddControl(10, swControlType_e.swControlType_Selectionbox, "Views", swControlAlign_e.swControlAlign_LeftEdge, 3, _
+        sel = group.AddControl(10, swControlType_e.swControlType_Selectionbox, "Views", swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, _
         "Choose the view on which the flags should be placed!")
         sel.Height = 70
 
         ' Id 8 must match the check in OnCheckboxCheck that hides the view box when the whole
         ' drawing is chosen.
-        cbAll = group.AddControl(8, swControlType_e.swControlType_Checkbox, lstrWhole_drawing, swControlAlign_e.swControlAlign_LeftEdge, 3, "Whole Drawing")
+        cbAll = group.AddControl(8, swControlType_e.swControlType_Checkbox, lstrWhole_drawing, swControlAlign_e.swControlAlign_LeftEdge,
+            swAddControlOptions_e.swControlOptions_Visible Or swAddControlOptions_e.swControlOptions_Enabled, "Whole Drawing")
         trcMsg("initPage() end")
         Exit Sub
 
@@ -246,7 +260,7 @@ err:
         Dim TransMatrix As LanroLio.MathTransform
         Dim pt As LanroLio.MathPoint
         Dim pos As Object
-        Dim viewPosition As LanroLio.MathVector
+        Dim viewAxis As LanroLio.MathVector
         Dim propString As String
         Dim strDimName As String
         Dim Angle As Double
@@ -262,21 +276,21 @@ err:
             trcMsg("flagsForView: " & swView.Name)
 
             Do While Not moAnn Is Nothing
-                ' Only visible annotations pass, and each type code needs its own option: 4 with
-                ' either dimension option, 7 surface, 2 datum, 5 form and position, 6 text.
-                If ((moAnn.OwnerType = 0) Or _
-                    (moAnn.OwnerType = 1)) And _
+                ' Only visible annotations pass, and each annotation type needs its own option: a
+                ' dimension either dimension option, the others their own.
+                If ((moAnn.OwnerType = swAnnotationOwner_e.swDetailingNoOwner) Or _
+                    (moAnn.OwnerType = swAnnotationOwner_e.swDetailingSheet)) And _
                     (Not moAnn.GetType() = 12) And _
-                    ((moAnn.GetType() = 4 And (prefDefAFlgDim = True Or prefDefAFlgInspDim = True)) Or _
-                    (moAnn.GetType() = 7 And prefDefAFlgSF = True) Or _
-                    (moAnn.GetType() = 2 And prefDefAFlgDatum = True) Or _
-                    (moAnn.GetType() = 5 And prefDefAFlgGTol = True) Or _
-                    (moAnn.GetType() = 6 And prefDefAFlgText = True)) _
+                    ((moAnn.GetType() = swAnnotationType_e.swDisplayDimension And (prefDefAFlgDim = True Or prefDefAFlgInspDim = True)) Or _
+                    (moAnn.GetType() = swAnnotationType_e.swSFSymbol And prefDefAFlgSF = True) Or _
+                    (moAnn.GetType() = swAnnotationType_e.swDatumTag And prefDefAFlgDatum = True) Or _
+                    (moAnn.GetType() = swAnnotationType_e.swGTol And prefDefAFlgGTol = True) Or _
+                    (moAnn.GetType() = swAnnotationType_e.swNote And prefDefAFlgText = True)) _
                     And moAnn.Visible = swAnnotationVisibilityState_e.swAnnotationVisible Then
 
                     ' The outer test let a dimension through if either dimension option is set.
                     ' Here inspection dimensions need bInspDim and all other dimensions need bDim.
-                    If (moAnn.GetType() = 4) Then
+                    If (moAnn.GetType() = swAnnotationType_e.swDisplayDimension) Then
                         If (moAnn.GetSpecificAnnotation.Inspection And prefDefAFlgInspDim = True) Or (Not moAnn.GetSpecificAnnotation.Inspection And prefDefAFlgDim = True) Then
                             'continue
                         Else
@@ -289,7 +303,7 @@ err:
 
                     ' With duplicates off, only dimensions already flagged somewhere in the
                     ' drawing are skipped. Other kinds are always flagged.
-                    If prefDuplicateFlags = False And moAnn.GetType = 4 Then
+                    If prefDuplicateFlags = False And moAnn.GetType = swAnnotationType_e.swDisplayDimension Then
                         strDimName = Split(propString, "|")(1)
                         trcMsg("dimName: " & strDimName)
                         If ExistsFlag(oDrw, strDimName) = True Then
@@ -332,7 +346,7 @@ err:
                     ' rotation is then subtracted.
                     Angle = Atan2((pos(0) - x0), (pos(1) - y0)) - swView.Angle
 
-                    If (moAnn.GetType = 7) Or (moAnn.GetType = 5) Then
+                    If (moAnn.GetType = swAnnotationType_e.swSFSymbol) Or (moAnn.GetType = swAnnotationType_e.swGTol) Then
                         totalOffset = totalOffset + 0.01  ' für Form und Lage und Oberflächensymbol (immer +10 mm)
                     End If
 
@@ -350,7 +364,7 @@ err:
                         tmpx = Cos(Angle) * (y_offset / 1000 + totalOffset)
                         tmpy = Sin(Angle) * (x_Offset / 1000 + totalOffset)
                     End If
-                    If moAnn.GetType = 4 Then
+                    If moAnn.GetType = swAnnotationType_e.swDisplayDimension Then
                         trcMsg(moAnn.GetSpecificAnnotation.GetType.ToString)
                         Dim oDispDim As LanroLio.DisplayDimension = moAnn.GetSpecificAnnotation
                         ' For these dimension types, x is pulled 4 mm toward zero. Values under 4
@@ -382,10 +396,10 @@ err:
 
                     '>> Create a vector in the 3D space
                     tmp = DblArr
-                    viewPosition = oMathUtils.CreateVector(tmp)
+                    viewAxis = oMathUtils.CreateVector(tmp)
 
                     '>> Create the transformation with translation and rotation
-                    TransMatrix = oMathUtils.CreateTransformRotateAxis(pt, viewPosition, -swView.Angle)
+                    TransMatrix = oMathUtils.CreateTransformRotateAxis(pt, viewAxis, -swView.Angle)
 
                     'Flagpunkt bestimmen:
                     DblArr(0) = pos(0)
@@ -441,8 +455,7 @@ nextannotation:
     End Sub
 
     Private Function OnHelp() As Boolean Implements SWPublished.PropertyManagerPage2Handler2.OnHelp
-        Dim cmdLine As String = "hh.exe """ & prefHomePath & "\doc\manual.chm"""
-        trcMsg(cmdLine)
+        trcMsg("hh.exe """ & prefHomePath & "\doc\manual.chm""")
         ' No return value is set, so OnHelp returns False.
         Shell("hh.exe """ & prefHomePath & "\doc\manual.chm""", AppWinStyle.NormalFocus)
     End Function

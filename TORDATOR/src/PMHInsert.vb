@@ -106,7 +106,7 @@ Public Class PMHInsert
             posParts = Split(GetProp(oDoc, "" & (GetNextFlagID(oDoc) - 1)), "|")
             prevPos = posParts(5)
             trcMsg(prevPos)
-            pos.Text = CStr(increment2(prevPos, 1))
+            pos.Text = increment2(prevPos, 1)
         Else
             pos.Text = CStr(getCounter())
         End If
@@ -177,7 +177,7 @@ ErrorTrap:
             ' Handlers compare incoming IDs against these fields, so the IDs 0 to 9 must stay
             ' unique.
             Me.group = Me.propMan.AddGroupBox(Me.IDgroup, _
-                lstrPruefmarken, 12)
+                lstrPruefmarken, swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
             ' Dropdown list
             Me.IDcombo = 1
@@ -257,7 +257,7 @@ ErrorTrap:
                 My.Resources.OptionPane_Insert_Flag)
 
             Me.IDposInsGrp = 6
-            Me.posInsGrp = Me.propMan.AddGroupBox(Me.IDposInsGrp, lstrLBEinfuegeposition, 12)
+            Me.posInsGrp = Me.propMan.AddGroupBox(Me.IDposInsGrp, lstrLBEinfuegeposition, swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
             'Add the list box
             Me.IDlbPos = 7
@@ -272,7 +272,7 @@ ErrorTrap:
             ' Optionen
             Me.IDoptGrp = 8
             Me.optGrp = Me.propMan.AddGroupBox(Me.IDoptGrp, _
-                lstrSettings, 12)
+                lstrSettings, swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
             'Add the Checkbox
             Me.IDcbTool = 9
@@ -326,10 +326,10 @@ ErrorTrap:
                     tName = tPos(0)
 
                     If Not getFlag(CStr(j)) Is Nothing Then
-                        If DirectCast(getFlag(CStr(j)), LanroLio.SketchBlockInstance).GetAttributeCount() = 1 Then
-                            s = CStr(j) & vbTab & DirectCast(getFlag(CStr(j)), LanroLio.SketchBlockInstance).GetAttributeValue("count") & vbTab & tName & vbTab
+                        If getFlag(CStr(j)).GetAttributeCount() = 1 Then
+                            s = CStr(j) & vbTab & getFlag(CStr(j)).GetAttributeValue("count") & vbTab & tName & vbTab
                         Else
-                            s = CStr(j) & vbTab & DirectCast(getFlag(CStr(j)), LanroLio.SketchBlockInstance).GetAttributeValue("pos") & vbTab & tName & vbTab
+                            s = CStr(j) & vbTab & getFlag(CStr(j)).GetAttributeValue("pos") & vbTab & tName & vbTab
                         End If
                         ' Records with fewer than six fields appear as empty entries.
                         If UBound(tPos) >= 5 Then
@@ -404,7 +404,6 @@ ErrorTrap:
         Dim oMathUtil As LanroLio.MathUtility
         Dim xc As Double
         Dim yc As Double
-        Dim oDrawDoc As Object
         Dim vOutline As Object
         Dim oRefView As LanroLio.View
         Dim msg As String
@@ -412,7 +411,7 @@ ErrorTrap:
         Dim vOrigin As Object
         Dim oTransform As LanroLio.MathTransform
         Dim xOffset As Double
-        Dim yOffset As Double
+        Dim corrAngle As Double
         Dim view_x As Double
         Dim view_y As Double
         Dim scale As Double
@@ -437,8 +436,7 @@ ErrorTrap:
 
         If Not bEvent Then Exit Function
 
-        oDrawDoc = oDoc
-        oSelMgr = oDrawDoc.SelectionManager
+        oSelMgr = oDoc.SelectionManager
         oMathUtil = theApp.GetMathUtility
 
         ' An empty position text blocks both steps and resets to selDim.
@@ -477,9 +475,9 @@ ErrorTrap:
                     If cbNoDim.Checked() = True Then
                         ' A free-standing flag anchors at the pick point with no annotation and
                         ' empty prefix, configuration and view fields.
-                        vPickPt = CType(oSelMgr.GetSelectionPoint(1), Object)
+                        vPickPt = oSelMgr.GetSelectionPoint(1)
                         trcMsg("selCnt: " & oSelMgr.GetSelectedObjectCount() & " " & oSelMgr.GetSelectedObjectType(1))
-                        ptTo = DirectCast(oMathUtil.CreatePoint(vPickPt), LanroLio.MathPoint)
+                        ptTo = oMathUtil.CreatePoint(vPickPt)
                         propString = prepareProp(Nothing, combo.ItemText(combo.CurrentSelection), "", "", "", pos.Text)
                         Me.state = "selPos"
 
@@ -489,9 +487,9 @@ ErrorTrap:
                     Or oSelMgr.GetSelectedObjectType2(1) = swSelectType_e.swSelGTOLS _
                     Or oSelMgr.GetSelectedObjectType2(1) = swSelectType_e.swSelDATUMTAGS) Then
 
-                        vPickPt = CType(oSelMgr.GetSelectionPoint(1), Object)
+                        vPickPt = oSelMgr.GetSelectionPoint(1)
                         trcMsg("selCnt: " & oSelMgr.GetSelectedObjectCount() & " " & oSelMgr.GetSelectedObjectType(1))
-                        ptTo = CType(oMathUtil.CreatePoint(vPickPt), LanroLio.MathPoint)
+                        ptTo = oMathUtil.CreatePoint(vPickPt)
 
                         blockPrefix = "A"
                         ' Block prefix B is used only for a DIN ISO 16901 general tolerance with
@@ -513,7 +511,7 @@ ErrorTrap:
 
                             Dim oModAno As LanroLio.Annotation
                             ' Only the first selected object is used.
-                            oModAno = DirectCast(oSelMgr.GetSelectedObject5(1), Object).GetAnnotation()
+                            oModAno = oSelMgr.GetSelectedObject5(1).GetAnnotation()
                             propString = prepareProp(oModAno,
                                                        combo.ItemText(combo.CurrentSelection).ToString,
                                                        blockPrefix.ToString,
@@ -546,7 +544,7 @@ ErrorTrap:
                 trcMsg("selCnt: " & oSelMgr.GetSelectedObjectCount() & " " & oSelMgr.GetSelectedObjectType(1))
 
                 'Gets the Location of click on the sketch
-                vPickPt = CType(oSelMgr.GetSelectionPoint(1), Object)
+                vPickPt = oSelMgr.GetSelectionPoint(1)
                 If Err.Number <> 0 Then Exit Function
                 Err.Clear()
 
@@ -554,8 +552,7 @@ ErrorTrap:
                 If Err.Number <> 0 Then Exit Function
                 Err.Clear()
 
-                ptFrom = DirectCast(oMathUtil.CreatePoint(vPickPt),
-                LanroLio.MathPoint)
+                ptFrom = oMathUtil.CreatePoint(vPickPt)
 
                 ' Reactivates the view recorded in the selDim step, so the transform and offsets
                 ' below use the view the reference was picked in.
@@ -563,7 +560,7 @@ ErrorTrap:
                     oDoc.ActivateView(oActView.Name)
                 End If
 
-                yOffset = 0
+                corrAngle = 0
                 view_x = 0
                 view_y = 0
                 scale = 1
@@ -573,13 +570,13 @@ ErrorTrap:
                     refCenter(0) = oRefView.Position(0)
                     refCenter(1) = oRefView.Position(1)
                     refCenter(2) = 0
-                    vOrigin = CType(refCenter, Object)
+                    vOrigin = refCenter
                     Dim oCenter As LanroLio.MathPoint = oMathUtil.CreatePoint(vOrigin)
 
                     refCenter(0) = 0
                     refCenter(1) = 0
                     refCenter(2) = 1
-                    vOrigin = CType(refCenter, Object)
+                    vOrigin = refCenter
 
                     view_x = oRefView.Position(0)
                     view_y = oRefView.Position(1)
@@ -587,16 +584,16 @@ ErrorTrap:
 
                     Dim axis As LanroLio.MathVector = oMathUtil.CreateVector(vOrigin)
                     ' Rotates about the view position around the z axis (0,0,1) by the negated
-                    ' view angle. yOffset holds that same negated angle and is passed on to
+                    ' view angle. corrAngle holds that same negated angle and is passed on to
                     ' insertDiagFlag.
                     oTransform = oMathUtil.CreateTransformRotateAxis(oCenter, axis, -oRefView.angle())
-                    yOffset = -oRefView.angle()
+                    corrAngle = -oRefView.angle()
                     vOutline = oRefView.GetOutline()
                     trcMsg("oView.GetOutline: " & Math.Round(vOutline(0), 3) & "," & Math.Round(vOutline(1), 3) & "," & Math.Round(vOutline(2), 3) & "," & Math.Round(vOutline(3), 3))
                     trcMsg("oView.Position: " & Math.Round(oRefView.Position(0), 3) & "," & Math.Round(oRefView.Position(1), 3))
 
-                    ptFrom = DirectCast(ptFrom.MultiplyTransform(oTransform), LanroLio.MathPoint)
-                    ptTo = DirectCast(ptTo.MultiplyTransform(oTransform), LanroLio.MathPoint)
+                    ptFrom = ptFrom.MultiplyTransform(oTransform)
+                    ptTo = ptTo.MultiplyTransform(oTransform)
 
                     If oRefView.IsBroken() Then
                         oDoc.ActivateSheet(oDoc.GetCurrentSheet().GetName())
@@ -607,20 +604,20 @@ ErrorTrap:
                     ' With no active view the scale comes from the sheet properties, elements 2
                     ' and 3. Example: values 1 and 2 give 0.5, so a click 0.1 from the origin
                     ' becomes 0.2.
-                    v = CType(oDoc.GetCurrentSheet().GetProperties(), Object)
+                    v = oDoc.GetCurrentSheet().GetProperties()
                     scale = v(2) / v(3)
                 End If
 
                 ' Direction from the anchor (ptTo) to the clicked flag location (ptFrom),
                 ' normalised. Both points are already rotated into the view's frame, so the angle
                 ' passed to insertDiagFlag ignores the view's own rotation.
-                vVec = DirectCast(ptFrom.Subtract(ptTo).Normalise(), LanroLio.MathVector)
+                vVec = ptFrom.Subtract(ptTo).Normalise()
                 trcMsg("vec: " & vVec.ArrayData(0) & ";" & vVec.ArrayData(1) & ";" & vVec.ArrayData(2))
 
                 loc(0) = 1
                 loc(1) = 0
                 loc(2) = 0
-                vVecX = DirectCast(oMathUtil.CreateVector(loc), LanroLio.MathVector)
+                vVecX = oMathUtil.CreateVector(loc)
 
                 trcMsg("vecX: " & vVecX.ArrayData(0) & ";" & vVecX.ArrayData(1) & ";" & vVecX.ArrayData(2))
                 vX = vVec.ArrayData(0)
@@ -656,7 +653,7 @@ ErrorTrap:
                                combo.ItemText(combo.CurrentSelection),
                                ptFrom.ArrayData(0) / scale,
                                ptFrom.ArrayData(1) / scale,
-                               Atan2(vX, vY), yOffset,
+                               Atan2(vX, vY), corrAngle,
                                getCounter, pos.Text)
                 Else
                     ' Coordinates are relative to the view position and divided by the view scale.
@@ -666,7 +663,7 @@ ErrorTrap:
                                combo.ItemText(combo.CurrentSelection),
                                (ptFrom.ArrayData(0) - view_x) / scale,
                                (ptFrom.ArrayData(1) - view_y) / scale,
-                               Atan2(vX, vY), yOffset,
+                               Atan2(vX, vY), corrAngle,
                                getCounter, pos.Text)
                 End If
 
@@ -685,9 +682,9 @@ ErrorTrap:
                             trcMsg(CStr(j) & ": " & pos.Text & " ?= " & lbPos.ItemText(j))
                             lbPos.SetSelectedItem(CShort(j + 1), True)
                             If cbGrouping.Checked Then
-                                pos.Text = CStr(increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 2))
+                                pos.Text = increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 2)
                             Else
-                                pos.Text = CStr(increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 1))
+                                pos.Text = increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 1)
                             End If
                             Exit For
                         End If
@@ -696,9 +693,9 @@ ErrorTrap:
                     ' In append mode the counter follows the next free ID after the write.
                     setCounter(GetNextFlagID(oDoc))
                     If cbGrouping.Checked Then
-                        pos.Text = CStr(increment2(pos.Text, 2))
+                        pos.Text = increment2(pos.Text, 2)
                     Else
-                        pos.Text = CStr(increment2(pos.Text, 1))
+                        pos.Text = increment2(pos.Text, 1)
                     End If
                 End If
 
@@ -758,7 +755,7 @@ ErrorTrap:
                     End If
 
                 Else
-                    pos.Text = CStr(increment2(pos.Text, 1))
+                    pos.Text = increment2(pos.Text, 1)
                 End If
 
             ElseIf Id = Me.IDcbInsert Then
@@ -786,7 +783,7 @@ ErrorTrap:
                         ' This assumes a record of at least six fields.
                         prevPos = parts(5)
                         trcMsg(prevPos)
-                        pos.Text = CStr(increment2(prevPos, 1))
+                        pos.Text = increment2(prevPos, 1)
 
                         setCounter(GetNextFlagID(CType(oDoc, LanroLio.ModelDoc2)))
 
@@ -898,7 +895,7 @@ ErrorTrap:
             If (cbGrouping.Checked() And (UBound(Split(pos.Text, ".")) = 0)) Then
                 pos.Text = pos.Text & ".0"
             ElseIf cbGrouping.Checked() Then
-                pos.Text = CStr(increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 2))
+                pos.Text = increment2(lbPos.ItemText(lbPos.CurrentSelection - 1), 2)
             End If
         End If
     End Sub
@@ -967,9 +964,9 @@ ErrorTrap:
                 If UBound(parts) >= 5 Then
 
                     If cbGrouping.Checked Then
-                        pos.Text = CStr(increment2(parts(5), 2))
+                        pos.Text = increment2(parts(5), 2)
                     Else
-                        pos.Text = CStr(increment2(parts(5), 1))
+                        pos.Text = increment2(parts(5), 1)
                     End If
 
                 End If

@@ -110,12 +110,12 @@ Partial Public Class PMHReport
 
         ' Shows the page with the choices saved last time. Nothing is shown when gen_tol_check
         ' returns False. The page is built once and reused on later calls.
-        Dim bSort As Boolean
+        Dim bGenTolOk As Boolean
         Const cSubName As String = "show"
 
 50:     trcMsg("PMHReport." & cSubName & "() begin")
-55:     bSort = gen_tol_check()
-56:     If bSort = False Then
+55:     bGenTolOk = gen_tol_check()
+56:     If bGenTolOk = False Then
 57:         Exit Sub
         End If
 
@@ -219,50 +219,73 @@ Partial Public Class PMHReport
         '--------------------------------------------
         ' Linke Spalte 
         '--------------------------------------------
-        propMan = theApp.CreatePropertyManagerPage(lstrReport, 11, Me, iRetVal)
+        propMan = theApp.CreatePropertyManagerPage(lstrReport,
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton Or
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton Or
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_CloseDialogButton, Me, iRetVal)
 
-        group_Renamed = propMan.AddGroupBox(0, lstrReportType, 12)
-        lblreptype = group_Renamed.AddControl(2, 1, lstrReportType, 1, 3, "")
+        group_Renamed = propMan.AddGroupBox(0, lstrReportType,
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
+        lblreptype = group_Renamed.AddControl(2, SwConst.swControlType_e.swControlType_Label, lstrReportType, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, "")
 
-        repType = group_Renamed.AddControl(2, 4, lstrReportType, 1, 3, lstrhint_reporttype)
-        repType_2 = group_Renamed.AddControl(2, 4, lstrReportType, 1, 3, lstrhint_reporttype_2)
+        repType = group_Renamed.AddControl(2, SwConst.swControlType_e.swControlType_Option, lstrReportType, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_reporttype)
+        repType_2 = group_Renamed.AddControl(2, SwConst.swControlType_e.swControlType_Option, lstrReportType, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_reporttype_2)
 
         'Selection of Word/Excel report
 
-        repTemplate = group_Renamed.AddControl(9, 7, lstrTemplate, 1, 3, lstrhint_reportTemplate)
+        repTemplate = group_Renamed.AddControl(9, SwConst.swControlType_e.swControlType_Combobox, lstrTemplate, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_reportTemplate)
 
-        group_Excel = propMan.AddGroupBox(0, "Excel", 12)
+        group_Excel = propMan.AddGroupBox(0, "Excel",
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
-        excel = group_Excel.AddControl(6, 2, lstrExp_Dim_Excel, 1, 3, lstrhint_excel)
-        excelSheets = group_Excel.AddControl(10, 2, lstrExcelSheetReport, 1, 3, lstrhint_excelsheets)
-        excelOle = group_Excel.AddControl(7, 2, lstrExcel_in_Sheet, 1, 3, lstrhint_excelondrawing)
-        excel_no_cover = group_Excel.AddControl(11, 2, lstrExcelSheetReport_no_cover, 1, 3, lstrhint_excel_no_cover)
+        excel = group_Excel.AddControl(6, SwConst.swControlType_e.swControlType_Checkbox, lstrExp_Dim_Excel, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_excel)
+        excelSheets = group_Excel.AddControl(10, SwConst.swControlType_e.swControlType_Checkbox, lstrExcelSheetReport, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_excelsheets)
+        excelOle = group_Excel.AddControl(7, SwConst.swControlType_e.swControlType_Checkbox, lstrExcel_in_Sheet, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_excelondrawing)
+        excel_no_cover = group_Excel.AddControl(11, SwConst.swControlType_e.swControlType_Checkbox, lstrExcelSheetReport_no_cover, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_excel_no_cover)
 
 
         ' Word
 
-        group_Word = propMan.AddGroupBox(10, "Word", 12)
+        group_Word = propMan.AddGroupBox(10, "Word",
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
-        useWord = group_Word.AddControl(8, 2, lstrCreate_Word_File, 1, 3, lstrhint_wordreport)
+        useWord = group_Word.AddControl(8, SwConst.swControlType_e.swControlType_Checkbox, lstrCreate_Word_File, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_wordreport)
 
-        add_Picture = group_Word.AddControl(1, 2, lstrAppend_Pictures, 1, 3, lstrhint_addpicture)
+        add_Picture = group_Word.AddControl(1, SwConst.swControlType_e.swControlType_Checkbox, lstrAppend_Pictures, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_addpicture)
 
 
         ' General Tolerance
-        groupGenTol = propMan.AddGroupBox(3, lstrGeneral_Tolerance, 12)
+        groupGenTol = propMan.AddGroupBox(3, lstrGeneral_Tolerance,
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
-        genTol = groupGenTol.AddControl(4, 1, lstrGeneral_Tolerance, 1, 3, lstrhint_generaltolerance)
-        calcGenTol = groupGenTol.AddControl(5, 2, lstrCalcGenTol, 1, 3, lstrhint_generaltolerance_calc)
+        genTol = groupGenTol.AddControl(4, SwConst.swControlType_e.swControlType_Label, lstrGeneral_Tolerance, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_generaltolerance)
+        calcGenTol = groupGenTol.AddControl(5, SwConst.swControlType_e.swControlType_Checkbox, lstrCalcGenTol, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_generaltolerance_calc)
 
-        calcTol = groupGenTol.AddControl(13, 2, lstrCalcTol, 1, 3, lstrhint_tolerances)
+        calcTol = groupGenTol.AddControl(13, SwConst.swControlType_e.swControlType_Checkbox, lstrCalcTol, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, lstrhint_tolerances)
 
         'qdas
 
-        group_ascii = propMan.AddGroupBox(10, "Q-DAS", 12)
+        group_ascii = propMan.AddGroupBox(10, "Q-DAS",
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 
-        useAscii = group_ascii.AddControl(12, 2, lstrCreate_Word_File, 1, 3, "Q-DAS")
+        useAscii = group_ascii.AddControl(12, SwConst.swControlType_e.swControlType_Checkbox, lstrCreate_Word_File, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, "Q-DAS")
 
-        create_ascii_only = group_ascii.AddControl(14, 2, My.Resources.QDAS_export, 1, 3, My.Resources.QDAS_export)
+        create_ascii_only = group_ascii.AddControl(14, SwConst.swControlType_e.swControlType_Checkbox, My.Resources.QDAS_export, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, My.Resources.QDAS_export)
 
         ' The caption passed to AddControl is replaced here, so the box reads "Q-DAS".
         useAscii.Caption = "Q-DAS"
@@ -314,9 +337,9 @@ errorHandler:   '****************************************
 
             trcMsg(cSubName)
 
-            ' OnClose stores reason 2 before it reads any control, so none of the fields below
+            ' OnClose stores the Cancel reason before it reads any control, so none of the fields below
             ' would be current.
-            If nReason = 2 Then
+            If nReason = SwConst.swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
                 trcMsg("AfterClose() exit")
                 Exit Sub
             End If
@@ -448,12 +471,9 @@ errorHandler:   '****************************************
 
             If prefUsedAscii = "False" Then frmMessage.Show()
 
-            Dim hwnd As IntPtr
-
-            hwnd = frmMessage.Handle
             ' -1 is HWND_TOPMOST and &H3 is SWP_NOSIZE or SWP_NOMOVE. The progress form stays
             ' above SOLIDWORKS, and the zero position and size are ignored.
-            SetWindowPos(hwnd.ToInt32, -1, 0, 0, 0, 0, &H3)
+            SetWindowPos(frmMessage.Handle.ToInt32, -1, 0, 0, 0, 0, &H3)
 
             Application.DoEvents()
 
@@ -528,7 +548,7 @@ errorHandler:   '****************************************
         Dim pm_DIMTOLU As String
         Dim File_QDAS As String
         Dim test() As String
-        Dim help_upper As String
+        Dim help_nominal As String
         Dim help_lower As String
         Dim sSheetName As String
 
@@ -633,7 +653,7 @@ errorHandler:   '****************************************
                     End Try
 
                     pm_DIMTEXT = valueTable(i, 2)
-                    help_upper = valueTable(i, 8)
+                    help_nominal = valueTable(i, 8)
                     help_lower = valueTable(i, 4)
                     pm_DIMTOLCALCU = valueTable(i, 5)
                     pm_DIMTOLL = valueTable(i, 6)
@@ -652,38 +672,38 @@ errorHandler:   '****************************************
 
 
                     objWriter.WriteLine("K2003/" & i & " " & Replace(any_round, ",", "."))
-                    objWriter.WriteLine("K2004/" & i & " " & CInt(0))
+                    objWriter.WriteLine("K2004/" & i & " " & 0)
                     objWriter.WriteLine("K2009/" & i & " " & round_symbol)
                     objWriter.WriteLine("K2091/" & i & " " & 2)
 
                     'Nennmaß
-                    If help_upper.Contains(",") = False And help_upper <> String.Empty And help_upper <> "0" Then
+                    If help_nominal.Contains(",") = False And help_nominal <> String.Empty And help_nominal <> "0" Then
                         ' A whole number gets a trailing comma so the padding below gives it three
                         ' decimals: "12" becomes "12,", then "12,000", written as "12.000". An
                         ' empty value and "0" are left as they are.
-                        help_upper = help_upper & ","
+                        help_nominal = help_nominal & ","
                     End If
-                    test = Split(help_upper, ",")
+                    test = Split(help_nominal, ",")
                     If test.Length > 1 Then
                         If test(1).Length <> 3 And test(1).Length <= 3 Then
                             While test(1).Length <> 3
                                 test(1) = test(1) & "0"
                             End While
-                            help_upper = test(0) & "," & test(1)
+                            help_nominal = test(0) & "," & test(1)
 
                         Else
                             If test(1).Length > 3 Then
                                 ' More decimals are rounded on the whole value: "10,0024" gives
                                 ' "10,002" and "12,9996" gives "13,000".
-                                help_upper = Format(Math.Round(CDbl(help_upper), 3), "0.000")
+                                help_nominal = Format(Math.Round(CDbl(help_nominal), 3), "0.000")
                             Else
-                                help_upper = valueTable(i, 8)
+                                help_nominal = valueTable(i, 8)
                             End If
                         End If
                     Else
-                        help_upper = valueTable(i, 8)
+                        help_nominal = valueTable(i, 8)
                     End If
-                    objWriter.WriteLine("K2101/" & i & " " & Replace(help_upper, ",", "."))
+                    objWriter.WriteLine("K2101/" & i & " " & Replace(help_nominal, ",", "."))
 
                     'tiefwert : begrenzung auf max 6 nachkommastellen
 
@@ -1454,7 +1474,7 @@ errorHandler:   '****************************************
             x = 1
             noOfPages = 1
 
-            xlSheet.Name = My.Resources.rep_Page & " " & CDbl(CStr(noOfPages))
+            xlSheet.Name = My.Resources.rep_Page & " " & noOfPages
             setExcelProp(xlSheet, oDoc, swModel)
             For i = 1 To nextflagid - 1
                 frmMessage.progress.Text = CShort(i / nextflagid / 2 * 100) + 50 & "%"
@@ -1989,7 +2009,7 @@ errorHandler:   '****************************************
 
             trcMsg("noflags: " & noflags & " nReason: " & nReason)
 
-            If Reason = 2 Then
+            If Reason = SwConst.swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
                 nReason = Reason
                 trcMsg(cSubName & " (exit1).")
                 Exit Sub
@@ -2039,7 +2059,7 @@ errorHandler:   '****************************************
             ' This applies only to reason 1. If Q-DAS only is off and no Word or Excel output is
             ' chosen, the page is shown again and create_report stops the report in AfterClose.
             ' For any other reason, create_report keeps its last value.
-            If nReason = 1 Then
+            If nReason = SwConst.swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Okay Then
 
                 If create_ascii_bool = False Then
                     If useWord.Checked = False And excelOle.Checked = False And excel.Checked = False And excelSheets.Checked = False And excel_no_cover.Checked = False Then
@@ -2065,7 +2085,7 @@ errorHandler:   '****************************************
             ' Pictures belong to the Word report, so they are never saved as on when Word is off.
             If Not useWord.Checked Then add_Picture.Checked = False
 
-            If Reason <> 2 Then
+            If Reason <> SwConst.swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
                 prefDefUseWord = useWord.Checked
                 prefDefUseGenTol = calcGenTol.Checked
                 prefDefUseTol = calcTol.Checked

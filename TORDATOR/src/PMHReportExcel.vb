@@ -56,13 +56,19 @@ show_Error:
 		trcMsg("initPage() begin")
 		
 		On Error GoTo initPage_Error
-        propMan = theApp.CreatePropertyManagerPage("Prüfbericht", 11, Me, lErrors)
+        propMan = theApp.CreatePropertyManagerPage("Prüfbericht",
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_OkayButton Or
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_CancelButton Or
+            SwConst.swPropertyManagerPageOptions_e.swPropertyManagerOptions_CloseDialogButton, Me, lErrors)
 		
 		'Fügt ein Gruppenfeld hinzu
-        group_Renamed = propMan.AddGroupBox(0, "Berichtart", 12)
+        group_Renamed = propMan.AddGroupBox(0, "Berichtart",
+            SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Expanded Or SwConst.swAddGroupBoxOptions_e.swGroupBoxOptions_Visible)
 		
-        repTemplate = group_Renamed.AddControl(2, 7, lstrReportType, 1, 3, "Wählen Sie die Vorlagedatei für den Prüfbericht aus!")
-        calcTol = group_Renamed.AddControl(1, 2, "Toleranzen berechnen", 1, 3, "Bestimmen Sie, ob die Toleranzen berechnet werden sollen!")
+        repTemplate = group_Renamed.AddControl(2, SwConst.swControlType_e.swControlType_Combobox, lstrReportType, SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, "Wählen Sie die Vorlagedatei für den Prüfbericht aus!")
+        calcTol = group_Renamed.AddControl(1, SwConst.swControlType_e.swControlType_Checkbox, "Toleranzen berechnen", SwConst.swControlAlign_e.swControlAlign_LeftEdge,
+            SwConst.swAddControlOptions_e.swControlOptions_Visible Or SwConst.swAddControlOptions_e.swControlOptions_Enabled, "Bestimmen Sie, ob die Toleranzen berechnet werden sollen!")
 
 		repTemplate.AddItems("Lieferant")
 		repTemplate.AddItems("Dorlerix")
@@ -92,7 +98,7 @@ initPage_Error:
 	End Sub
 	
     Private Sub SWPublished_PropertyManagerPage2Handler2_OnClose(ByVal Reason As Integer) Implements SWPublished.PropertyManagerPage2Handler2.OnClose
-        Dim i, toleranceType As Short
+        Dim i, tolPrecision As Short
 	    Dim theExcel As Microsoft.Office.Interop.Excel.Application
 	    Dim sheet As Object
 	    Dim isFunc As Boolean
@@ -119,10 +125,10 @@ initPage_Error:
 	    Dim maxNoFuncs As Short
 	    Dim maxNoExtTols As Short
 	    Dim infoText As String
-	    Dim maus As String
+	    Dim sFlagNr As String
 
-        ' Reason 2 is the cancel close reason, so no report is built.
-        If Reason = 2 Then
+        ' On Cancel no report is built.
+        If Reason = SwConst.swPropertyManagerPageCloseReasons_e.swPropertyManagerPageClose_Cancel Then
             Exit Sub
         End If
         Dim doc As LanroLio.ModelDoc2
@@ -161,10 +167,10 @@ initPage_Error:
         ' Markers are numbered from 1 to one below GetNextFlagID. A number whose property is empty
         ' is skipped. The text before the first "|" decides between function and dimension marker.
         For flagNr = 1 To noFlags - 1
-            maus = flagNr
-            If GetProp(doc, maus) <> "" Then
-                maus = flagNr
-                If Split(GetProp(doc, maus), "|")(0) = prefstrLabelType_Funktion Then
+            sFlagNr = flagNr
+            If GetProp(doc, sFlagNr) <> "" Then
+                sFlagNr = flagNr
+                If Split(GetProp(doc, sFlagNr), "|")(0) = prefstrLabelType_Funktion Then
                     noFuncs += 1
                 Else
                     noExtTols += 1
@@ -201,10 +207,10 @@ initPage_Error:
 
         'Alle Marken durchlaufen
         For i = 1 To noFlags - 1
-            maus = i
-            If GetProp(doc, maus) <> "" Then
-                maus = i
-                If Split(GetProp(doc, maus), "|")(0) = prefstrLabelType_Funktion Then
+            sFlagNr = i
+            If GetProp(doc, sFlagNr) <> "" Then
+                sFlagNr = i
+                If Split(GetProp(doc, sFlagNr), "|")(0) = prefstrLabelType_Funktion Then
                     'Funktionsmarke
                     ' Past the template's last function sheet (more than 40 markers) a marker is
                     ' left out rather than written over a dimension sheet.
@@ -272,7 +278,7 @@ anReportError:
 	End Sub
 	
     Private Sub writeLine_Renamed(ByRef propString As String, ByRef oSheet As Microsoft.Office.Interop.Excel.Worksheet, ByRef row As Short, ByRef pos As Short, ByRef extTol As Boolean)
-        Dim i, obP, obPMinor, toleranceType As Short
+        Dim i, obP, obPMinor, tolPrecision As Short
         Dim allDimText As String
         Dim dimText As String
         Dim dimPrefix As String
@@ -318,9 +324,9 @@ anReportError:
 	        If selMgr.GetSelectedObjectCount > 0 Then
                 fc = selMgr.GetSelectedObject5(1)
                 dim_Renamed = fc.GetDimension
-		        ' Type 3 is handled as angular and converted as degrees, all others as
+		        ' An angular dimension is converted as degrees, all others as
 		        ' millimetres.
-		        If fc.GetType = 3 Then
+		        If fc.GetType = SwConst.swDimensionType_e.swAngularDimension Then
 			        prefix = "deg"
 		        Else
 			        prefix = "mm"
@@ -334,13 +340,13 @@ anReportError:
                 If fc.GetPrimaryPrecision2 <> -2 Then
                     obP = fc.GetPrimaryPrecision2
                 End If
-                toleranceType = 2
+                tolPrecision = 2
                 If fc.GetPrimaryTolPrecision2 = -3 Then
-                    toleranceType = obP
+                    tolPrecision = obP
                 ElseIf fc.GetPrimaryTolPrecision2 = -2 Then
-                    toleranceType = 2
+                    tolPrecision = 2
                 Else
-                    toleranceType = fc.GetPrimaryTolPrecision2
+                    tolPrecision = fc.GetPrimaryTolPrecision2
                 End If
 
                 obZahlText = ""
@@ -354,17 +360,17 @@ anReportError:
                     obZahlMinor = dim_Renamed.GetSystemValue2("")
                     trcMsg("tol: " & dim_Renamed.FullName & " " & convert(tol(0), prefix) & " " & convert(tol(1), prefix))
 
-                    If dim_Renamed.GetToleranceType = 4 Then 'symmetrical
+                    If dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolSYMMETRIC Then 'symmetrical
                         ' A symmetric tolerance uses only tol(1), subtracted for one limit and
                         ' added for the other. Example: 10.00 ± 0.05 gives 9.95 and 10.05.
-                        obZahl = System.Math.Round(convert(obZahl, prefix), obP) - System.Math.Round(convert(tol(1), prefix), toleranceType)
-                        obZahlMinor = System.Math.Round(convert(obZahlMinor, prefix), obP) + System.Math.Round(convert(tol(1), prefix), toleranceType)
+                        obZahl = System.Math.Round(convert(obZahl, prefix), obP) - System.Math.Round(convert(tol(1), prefix), tolPrecision)
+                        obZahlMinor = System.Math.Round(convert(obZahlMinor, prefix), obP) + System.Math.Round(convert(tol(1), prefix), tolPrecision)
                     Else
                         ' Each limit is the nominal plus one tolerance value, each rounded to its
                         ' own precision before adding. Example: nominal 10.00 with tolerances
                         ' -0.05 and +0.10 gives 9.95 and 10.1.
-                        obZahl = System.Math.Round(convert(obZahl, prefix), obP) + System.Math.Round(convert(tol(0), prefix), toleranceType)
-                        obZahlMinor = System.Math.Round(convert(obZahlMinor, prefix), obP) + System.Math.Round(convert(tol(1), prefix), toleranceType)
+                        obZahl = System.Math.Round(convert(obZahl, prefix), obP) + System.Math.Round(convert(tol(0), prefix), tolPrecision)
+                        obZahlMinor = System.Math.Round(convert(obZahlMinor, prefix), obP) + System.Math.Round(convert(tol(1), prefix), tolPrecision)
                     End If
 
                     obZahlText = "" & obZahl & " - " & obZahlMinor
@@ -377,20 +383,20 @@ anReportError:
                 dimText = System.Math.Round(convert(dim_Renamed.GetSystemValue2(""), prefix), obP)
 
                 trcMsg("dimText: " & dimText)
-                trcMsg("dimPrefix: " & fc.GetText(1))
-                If fc.GetText(1) = "<MOD-DIAM>" Then
+                trcMsg("dimPrefix: " & fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextPrefix))
+                If fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextPrefix) = "<MOD-DIAM>" Then
                     dimPrefix = "Ø "
-                ElseIf fc.GetText(1) = "<MOD-DEG>" Then
+                ElseIf fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextPrefix) = "<MOD-DEG>" Then
                     dimPrefix = "º "
                 Else
-                    dimPrefix = fc.GetText(1)
-                    If fc.GetText(1) <> "" Then
+                    dimPrefix = fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextPrefix)
+                    If fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextPrefix) <> "" Then
                         dimPrefix &= " "
                     End If
                 End If
 
 
-                If (dim_Renamed.GetToleranceType = 2) Then 'bilateral
+                If (dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolBILAT) Then 'bilateral
                     obVz = "+"
                     obVzMinor = "+"
                     ' The signs come from the raw values and the magnitudes are printed with Abs,
@@ -401,20 +407,20 @@ anReportError:
                         obVzMinor = "-"
                     End If
                     dimPrefix = dimPrefix & dimText & "  " & obVz & _
-                                System.Math.Abs(System.Math.Round(convert(tol(0), prefix), toleranceType)) & " " & _
-                                obVzMinor & System.Math.Abs(System.Math.Round(convert(tol(1), prefix), toleranceType))
+                                System.Math.Abs(System.Math.Round(convert(tol(0), prefix), tolPrecision)) & " " & _
+                                obVzMinor & System.Math.Abs(System.Math.Round(convert(tol(1), prefix), tolPrecision))
 
-                ElseIf (dim_Renamed.GetToleranceType = 4) Then 'symmetrical
+                ElseIf (dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolSYMMETRIC) Then 'symmetrical
                     dimPrefix = dimPrefix & dimText & " ± " & _
-                                System.Math.Round(convert(tol(1), prefix), toleranceType)
+                                System.Math.Round(convert(tol(1), prefix), tolPrecision)
 
-                ElseIf (dim_Renamed.GetToleranceType = 3) Then
+                ElseIf (dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolLIMIT) Then
                     ' Tolerance type 3 prints the two computed limits instead of nominal and
                     ' deviation.
                     dimPrefix = dimPrefix & obZahlSmallText & "  " & tolSmallText
-                ElseIf (dim_Renamed.GetToleranceType = 7) Then
+                ElseIf (dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolFIT) Then
                     dimPrefix = dimPrefix & dimText & " " & dim_Renamed.GetToleranceFitValues
-                ElseIf (dim_Renamed.GetToleranceType = 0) Then
+                ElseIf (dim_Renamed.GetToleranceType = SwConst.swTolType_e.swTolNONE) Then
                     obZahlText = ""
                     dimPrefix = dimPrefix & dimText
                 Else
@@ -422,12 +428,12 @@ anReportError:
                 End If
 
                 ' Postfix
-                If fc.GetText(2) = "<MOD-DIAM>" Then
+                If fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextSuffix) = "<MOD-DIAM>" Then
                     dimPrefix = dimPrefix + "Ø"
-                ElseIf fc.GetText(2) = "<MOD-DEG>" Then
+                ElseIf fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextSuffix) = "<MOD-DEG>" Then
                     dimPrefix = dimPrefix + "º"
                 Else
-                    dimPrefix = dimPrefix + fc.GetText(2)
+                    dimPrefix = dimPrefix + fc.GetText(SwConst.swDimensionTextParts_e.swDimensionTextSuffix)
                 End If
 
                 ' Without tolerance calculation the limits are not written to columns 11 and 13.

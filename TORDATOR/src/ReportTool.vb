@@ -95,8 +95,6 @@ Public Class ReportTool
 
         Dim i As Integer
 
-        Dim entry As String
-        Dim indexType As String = ""
         Dim strDate As String
         Dim strDatTmp, strSerLicense As String
         Dim licInfo() As String
@@ -309,10 +307,8 @@ Public Class ReportTool
         logOK = theApp.AddMenuItem2(swDocumentTypes_e.swDocDRAWING, iCookie, lstrHelp & "@" + menuName, -1, "anHelp", "DocNONE_ItemUpdate", lstrTTHilfe)
         logOK = theApp.AddMenuItem2(swDocumentTypes_e.swDocDRAWING, iCookie, "Info soldafen Solution@" + menuName, -1, "anInfo", "DocNONE_ItemUpdate", lstrTTInfo)
 
-        entry = "General"
-        indexType = "Tordator_Path"
         strDatTmp = ""
-        prefHomePath = getString(entry, indexType, strDatTmp, prefIniFile)
+        prefHomePath = getString("General", "Tordator_Path", strDatTmp, prefIniFile)
         iDrwToolBarID = theApp.AddToolbar4(iCookie, "TORDATOR", prefHomePath & "\icon\TL2.bmp", prefHomePath & "\icon\TL2.bmp", -1, 8)
 
         Call setNLSLanguage()
@@ -544,7 +540,7 @@ err:
         Dim oInstance As LanroLio.SketchBlockInstance
         Dim objTmp As Object
         Dim oNote As LanroLio.Note
-        Dim objPoint As Object
+        Dim objNotes As Object
         Dim objPos As Object
         Dim i As Short
         Dim k As Short
@@ -571,8 +567,8 @@ err:
                     y = oInstance.InstancePosition.ArrayData(1)
                     angle = oInstance.Angle
                     countTmp = oInstance.GetAttributeValue("count")
-                    objPoint = block.GetNotes
-                    oNote = objPoint(0)
+                    objNotes = block.GetNotes
+                    oNote = objNotes(0)
                     objPos = oNote.GetAnnotation().GetPosition
                     xTmp = objPos(0)
                     yTmp = objPos(1)
@@ -594,9 +590,9 @@ err:
         Dim i As Short
         Dim propertyTmp As String
         Dim value() As String
-        Dim tol As String
+        Dim tool As String
         Dim view As String
-        Dim blockNameDiagFlag As String
+        Dim config As String
         Dim oActSketchBlock As LanroLio.SketchBlockInstance
         Dim objDispDim As LanroLio.DisplayDimension
         Dim oSelectData As LanroLio.SelectData
@@ -622,19 +618,19 @@ err:
                 trcMsg("Ansicht: " & view)
 
                 If Left(theApp.ActiveDoc.GetCustomInfoValue("", "TORDATOR_GenTol"), 13) = "DIN ISO 16901" Then
-                    tol = "A"
-                    If UBound(value) >= 2 Then tol = value(2)
-                    trcMsg("tool: " & tol)
+                    tool = "A"
+                    If UBound(value) >= 2 Then tool = value(2)
+                    trcMsg("tool: " & tool)
                     If UBound(value) >= 3 Then
-                        blockNameDiagFlag = value(3)
+                        config = value(3)
                     Else
-                        blockNameDiagFlag = ""
+                        config = ""
                     End If
-                    trcMsg("Konfiguration: " & blockNameDiagFlag)
+                    trcMsg("Konfiguration: " & config)
                     frmDim1.cbTool.Visible = True
                     frmDim1.lblName.Text = value(1)
                     trcMsg("dim: " & value(1))
-                    If tol = "A" Then
+                    If tool = "A" Then
                         frmDim1.cbTool.CheckState = CheckState.Unchecked
                     Else
                         frmDim1.cbTool.CheckState = CheckState.Checked
@@ -642,12 +638,12 @@ err:
                     frmDim1.ShowDialog()
                     If frmDim1.bSave = True Then
                         If frmDim1.cbTool.CheckState = CheckState.Unchecked Then
-                            tol = "A"
+                            tool = "A"
                         Else
-                            tol = "B"
+                            tool = "B"
                         End If
                         setProp(theApp.ActiveDoc, oActSketchBlock.GetAttributeValue("count"), _
-                            value(0) & "|" & value(1) & "|" & tol & "|" & blockNameDiagFlag & "|" & view & "|" & _
+                            value(0) & "|" & value(1) & "|" & tool & "|" & config & "|" & view & "|" & _
                             oActSketchBlock.GetAttributeValue("pos") _
                             )
                     End If

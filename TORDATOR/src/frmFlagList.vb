@@ -57,7 +57,7 @@ Friend Class frmFlagList
 
         Dim strFlagText As String
         Dim strDimText As String
-        Dim strPos As String
+        Dim strFlagType As String
         Dim Text1 As String
         Dim Text2 As String
         Dim lngTabPos As Short = 0
@@ -72,7 +72,7 @@ Friend Class frmFlagList
                 If GetProp(swModel, CStr(lngFlag)) <> "" Then
                     propText = Split(GetProp(swModel, CStr(lngFlag)), "|")
 
-                    strPos = propText(0)
+                    strFlagType = propText(0)
                     strFlagText = CStr(lngFlag) & vbTab & getFlag(CStr(lngFlag)).GetAttributeValue("pos") & vbTab & propText(0) & vbTab
 
                     Dim strtool As String = "A"
@@ -85,11 +85,11 @@ Friend Class frmFlagList
                     trcMsg("Ansicht: " & strAnsicht)
 
                     ' Modell und Bemassung
-                    Dim ftTool As tFlag
-                    ftTool = getFlagType(strPos)
-                    Dim sTool As String = ftTool.symbol
-                    If sTool = "$delta" Then sTool = "Δ"
-                    Dim strToolLabel As String = sTool & CStr(lngFlag)
+                    Dim ftFlag As tFlag
+                    ftFlag = getFlagType(strFlagType)
+                    Dim sSymbol As String = ftFlag.symbol
+                    If sSymbol = "$delta" Then sSymbol = "Δ"
+                    Dim strFlagLabel As String = sSymbol & CStr(lngFlag)
                     ' A leading "#" marks free text rather than a dimension name. The "#" is
                     ' stripped and each "*" becomes a line break, so "#10±0.1*Ra 1.6" shows as two
                     ' lines.
@@ -189,8 +189,7 @@ Friend Class frmFlagList
 	
     Private Sub tabFlags_ItemClick(ByVal Item As System.Windows.Forms.ListViewItem)
 
-        Dim existflag As String = (tabflags.SelectedItems.Item(0).SubItems.Item(3).Text)
-        selectFlag(existflag, True, False)
+        selectFlag(tabflags.SelectedItems.Item(0).SubItems.Item(3).Text, True, False)
     End Sub
 	
 	Private Sub tabFlags_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tabflags.MouseDown

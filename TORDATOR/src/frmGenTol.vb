@@ -47,7 +47,7 @@ nocustom:
         Dim swModel As LanroLio.ModelDoc2
         swModel = theApp.ActiveDoc
         ' Adding does not overwrite an existing property, so the value is also assigned directly.
-        swModel.AddCustomInfo3("", "TORDATOR_GenTol", 30, Combo1.Text)
+        swModel.AddCustomInfo3("", "TORDATOR_GenTol", SwConst.swCustomInfoType_e.swCustomInfoText, Combo1.Text)
         swModel.CustomInfo2("", "TORDATOR_GenTol") = Combo1.Text
 nocustom:
         On Error GoTo 0

@@ -34,7 +34,7 @@ Friend Class frmInfo
     Private Sub Text1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.Leave
         Me.Close()
     End Sub
-    Private Sub Text2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lblTordatorMajorVersion.Click
+    Private Sub lblTordatorMajorVersion_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lblTordatorMajorVersion.Click
         Me.Close()
     End Sub
     ''' <summary>

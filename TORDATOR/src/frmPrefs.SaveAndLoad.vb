@@ -22,91 +22,91 @@ Partial Friend Class frmPrefs
             ' property's value read from the active model, while the INI below stores the names
             ' themselves. With no active document the qdas_ globals keep their values.
             If Not query.swModel Is Nothing Then
-                query.Fieldname = CStr(Me.txtTeilebzg.Text)
+                query.Fieldname = Me.txtTeilebzg.Text
                 qdas_Teilebezeichnung = query.CustomInfo_Value
 
-                query.Fieldname = CStr(Me.txtTeileAenderungstand.Text)
+                query.Fieldname = Me.txtTeileAenderungstand.Text
                 qdas_aenderungsstand_part = query.CustomInfo_Value
 
-                query.Fieldname = CStr(Me.txtTeilenr.Text)
+                query.Fieldname = Me.txtTeilenr.Text
                 qdas_Teilenummer = query.CustomInfo_Value
 
-                query.Fieldname = CStr(Me.txtZeichnungsaend.Text)
+                query.Fieldname = Me.txtZeichnungsaend.Text
                 qdas_Zeichnungsänderung = query.CustomInfo_Value
 
-                query.Fieldname = CStr(Me.txtBemerkung.Text)
+                query.Fieldname = Me.txtBemerkung.Text
                 qdas_Bemerkung = query.CustomInfo_Value
 
-                query.Fieldname = CStr(Me.txtZeichnungsnr.Text)
+                query.Fieldname = Me.txtZeichnungsnr.Text
                 qdas_Zeichnungsnummer = query.CustomInfo_Value
             End If
 
-            WritePrivateProfileString("QDAS", "Teilebzg", CStr(Me.txtTeilebzg.Text), prefIniFile)
-            WritePrivateProfileString("QDAS", "TeileAenderungstand", CStr(Me.txtTeileAenderungstand.Text), prefIniFile)
-            WritePrivateProfileString("QDAS", "Teilenr", CStr(Me.txtTeilenr.Text), prefIniFile)
-            WritePrivateProfileString("QDAS", "Zeichnungsaend", CStr(Me.txtZeichnungsaend.Text), prefIniFile)
-            WritePrivateProfileString("QDAS", "Bemerkung", CStr(Me.txtBemerkung.Text), prefIniFile)
-            WritePrivateProfileString("QDAS", "Zeichnungsnr", CStr(Me.txtZeichnungsnr.Text), prefIniFile)
+            WritePrivateProfileString("QDAS", "Teilebzg", Me.txtTeilebzg.Text, prefIniFile)
+            WritePrivateProfileString("QDAS", "TeileAenderungstand", Me.txtTeileAenderungstand.Text, prefIniFile)
+            WritePrivateProfileString("QDAS", "Teilenr", Me.txtTeilenr.Text, prefIniFile)
+            WritePrivateProfileString("QDAS", "Zeichnungsaend", Me.txtZeichnungsaend.Text, prefIniFile)
+            WritePrivateProfileString("QDAS", "Bemerkung", Me.txtBemerkung.Text, prefIniFile)
+            WritePrivateProfileString("QDAS", "Zeichnungsnr", Me.txtZeichnungsnr.Text, prefIniFile)
 
             'Log Datei'
 
             If txtLogFileName.Text <> "" Then
-                WritePrivateProfileString("General", "log", CStr(Me.txtLogFileName.Text), prefIniFile)
+                WritePrivateProfileString("General", "log", Me.txtLogFileName.Text, prefIniFile)
                 prefLogFileName = txtLogFileName.Text
             End If
 
             'Identifikationsmerkmal'
             If txtIdentProp.Text <> "" Then
-                WritePrivateProfileString("General", "identprop", CStr(Me.txtIdentProp.Text), prefIniFile)
+                WritePrivateProfileString("General", "identprop", Me.txtIdentProp.Text, prefIniFile)
                 prefIdentProp = txtIdentProp.Text
             End If
             'Versionsmerkmal'
             If txtVersionProp.Text <> "" Then
-                WritePrivateProfileString("General", "versionprop", CStr(Me.txtVersionProp.Text), prefIniFile)
+                WritePrivateProfileString("General", "versionprop", Me.txtVersionProp.Text, prefIniFile)
                 prefVersionProp = txtVersionProp.Text
             End If
             'Benanntes Tabellen'
-            WritePrivateProfileString("General", "namedTable", CStr(Me.txtNamedTable.Text), prefIniFile)
+            WritePrivateProfileString("General", "namedTable", Me.txtNamedTable.Text, prefIniFile)
             prefNamedTable = txtNamedTable.Text
             'EMP'
-            WritePrivateProfileString("General", "empbdot", CStr(Me.txtEMPBDot.Text), prefIniFile)
+            WritePrivateProfileString("General", "empbdot", Me.txtEMPBDot.Text, prefIniFile)
             prefEMPBDot = txtEMPBDot.Text
             'LFG'
-            WritePrivateProfileString("General", "lfgdot", CStr(Me.txtLFGDot.Text), prefIniFile)
+            WritePrivateProfileString("General", "lfgdot", Me.txtLFGDot.Text, prefIniFile)
             prefLFGDot = txtLFGDot.Text
             'Daten'
-            WritePrivateProfileString("General", "data", CStr(Me.txtDataDir.Text), prefIniFile)
+            WritePrivateProfileString("General", "data", Me.txtDataDir.Text, prefIniFile)
             prefDataDir = txtDataDir.Text
             'Excel XLT'
-            WritePrivateProfileString("General", "excelXlt", CStr(Me.txtExcelXlt.Text), prefIniFile)
+            WritePrivateProfileString("General", "excelXlt", Me.txtExcelXlt.Text, prefIniFile)
             prefExcelXlt = txtExcelXlt.Text
             'Excel OLE XLT'
-            WritePrivateProfileString("General", "excelOLEXlt", CStr(Me.txtExcelOLEXlt.Text), prefIniFile)
+            WritePrivateProfileString("General", "excelOLEXlt", Me.txtExcelOLEXlt.Text, prefIniFile)
             prefExcelOLEXlt = txtExcelOLEXlt.Text
 
             'Excel Tabellen mit Deckblatt'
-            WritePrivateProfileString("General", "excelCoverSheetXlt", CStr(Me.txtExcel_Cover.Text), prefIniFile)
+            WritePrivateProfileString("General", "excelCoverSheetXlt", Me.txtExcel_Cover.Text, prefIniFile)
             prefExcelCoverSheetXlt = txtExcel_Cover.Text
             'Excel Tabellen ohne Deckblatt'
-            WritePrivateProfileString("General", "excelSheetXlt_no_cover", CStr(Me.txtExcel_no_Cover.Text), prefIniFile)
+            WritePrivateProfileString("General", "excelSheetXlt_no_cover", Me.txtExcel_no_Cover.Text, prefIniFile)
             ' This value is read back from the INI key just written, with
             ' report_sheet_no_cover.xlt as the default, rather than taken from the text box.
             prefExcelSheetXlt = getString("General", "excelSheetXlt_no_cover", "report_sheet_no_cover.xlt", prefIniFile)
 
 
             'QDAS Dir'
-            WritePrivateProfileString("General", "qdasdir", CStr(pref_QDAS_Dir), prefIniFile)
+            WritePrivateProfileString("General", "qdasdir", pref_QDAS_Dir, prefIniFile)
 
             'QDAS File'
-            WritePrivateProfileString("General", "qdasfile", CStr(pref_QDAS_name), prefIniFile)
+            WritePrivateProfileString("General", "qdasfile", pref_QDAS_name, prefIniFile)
 
             'Excel row count'
-            WritePrivateProfileString("General", "excelrow", CStr(Me.txtexcel_row.Text), prefIniFile)
+            WritePrivateProfileString("General", "excelrow", Me.txtexcel_row.Text, prefIniFile)
             ' The row count is stored as typed, with no numeric check.
             prefExcel_Row = txtexcel_row.Text
 
             'Excel end pages'
-            WritePrivateProfileString("General", "excel_endpages", CStr(Me.txt_endpages.Text), prefIniFile)
+            WritePrivateProfileString("General", "excel_endpages", Me.txt_endpages.Text, prefIniFile)
             prefExcel_endpages = txt_endpages.Text
 
             'Sprache'
@@ -115,7 +115,7 @@ Partial Friend Class frmPrefs
                 ' German, "Serial number" for English), while prefLicenceType takes the combo's
                 ' display text. Indexes 0, 1 and 2 must keep the Demo, Serial, Floating order of
                 ' secMode in frmPrefs_Load.
-                WritePrivateProfileString("Language", "Language", CStr(Me.cmb_lang.Text), prefIniFile)
+                WritePrivateProfileString("Language", "Language", Me.cmb_lang.Text, prefIniFile)
                 If cmb_lang.Text = "German" Then
                     If txtSecurityMode.SelectedIndex = 0 Then
                         WritePrivateProfileString("Security", "LicenceType", "Demoversion", prefIniFile)
@@ -220,7 +220,7 @@ Partial Friend Class frmPrefs
             ' With the table inactive, an empty tolTable is stored, which the check below also
             ' relies on.
             If Me.activeTolTable.CheckState = CheckState.Checked Then
-                WritePrivateProfileString("General", "tolTable", CStr(txtTolTable.Text), prefIniFile)
+                WritePrivateProfileString("General", "tolTable", txtTolTable.Text, prefIniFile)
                 prefTolTable = txtTolTable.Text
             Else
                 WritePrivateProfileString("General", "tolTable", "", prefIniFile)
@@ -243,7 +243,7 @@ Partial Friend Class frmPrefs
             End If
 
             If Me.activeUserTolTable.CheckState = CheckState.Checked Then
-                WritePrivateProfileString("General", "userTolTable", CStr(txtUserTolTable.Text), prefIniFile)
+                WritePrivateProfileString("General", "userTolTable", txtUserTolTable.Text, prefIniFile)
                 prefUserTolTable = txtUserTolTable.Text
             Else
                 WritePrivateProfileString("General", "userTolTable", "", prefIniFile)
@@ -358,9 +358,9 @@ Partial Friend Class frmPrefs
             ' A wrapped exception carries its cause in InnerException, so that message is
             ' preferred when present.
             If err.InnerException IsNot Nothing Then
-                str = "Fehler in  btnOk " + err.InnerException.Message.ToString
+                str = "Fehler in  btnOk " + err.InnerException.Message
             Else
-                str = "Fehler in  btnOk " + err.Message.ToString
+                str = "Fehler in  btnOk " + err.Message
             End If
             trcMsg(str)
         End Try

@@ -147,7 +147,7 @@ Partial Friend Class frmPrefs
 	
 	Private Sub btn_dir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btn_dir.Click
 		
-		Dim bowse_folder As System.Windows.Forms.FolderBrowserDialog
+		Dim browse_folder As System.Windows.Forms.FolderBrowserDialog
 		Dim chosen_dir As String
 		Dim msg As String
 		
@@ -158,14 +158,14 @@ Partial Friend Class frmPrefs
 			msg = "Bitte wählen Sie einen Ordner aus"
 		End If 
 		
-		bowse_folder = New System.Windows.Forms.FolderBrowserDialog
-		bowse_folder.Description = msg
-		bowse_folder.ShowNewFolderButton = True
-		bowse_folder.ShowDialog(Me)
+		browse_folder = New System.Windows.Forms.FolderBrowserDialog
+		browse_folder.Description = msg
+		browse_folder.ShowNewFolderButton = True
+		browse_folder.ShowDialog(Me)
 		
-		bowse_folder.RootFolder = System.Environment.SpecialFolder.Desktop
+		browse_folder.RootFolder = System.Environment.SpecialFolder.Desktop
 		' The dialog is new, so SelectedPath is empty unless the user picked a folder.
-		chosen_dir = bowse_folder.SelectedPath
+		chosen_dir = browse_folder.SelectedPath
 		
 		' An empty path keeps the data folder that is already in the text box.
 		If chosen_dir = "" Then 

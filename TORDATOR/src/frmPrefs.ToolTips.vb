@@ -151,7 +151,7 @@ Partial Friend Class frmPrefs
 
     End Sub
 
-    Private Sub txtExcelOLEXlt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExcelOLEXlt.MouseHover
+    Private Sub txtExcelOLEXlt_onhover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExcelOLEXlt.MouseHover
         Tooltip_Text(My.Resources.FormPref_Excel_SheetTemplate, txtExcelOLEXlt, txtExcelOLEXlt.PointToClient(Control.MousePosition))
 
     End Sub

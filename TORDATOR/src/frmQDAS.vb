@@ -4,7 +4,7 @@ Public Class frmQDAS
     ''' The fields are filled from the values already held in memory, so reopening the form shows
     ''' the last saved folder and name.
     ''' </summary>
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmQDAS_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         btn_dir_qdas.Text = lstrSearch_Dir
         lbl_qdas_dir.Text = My.Resources.QDAS_Directory
         txt_qdas_dir.Text = pref_QDAS_Dir
@@ -48,7 +48,6 @@ Public Class frmQDAS
     Private Sub qdas_file_name_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles qdas_file_name.CheckedChanged
         Dim stItemArray() As String
         Dim stName As String
-        Dim stItem As String
         Dim swModel As LanroLio.ModelDoc2
 
         swModel = theApp.ActiveDoc
@@ -63,8 +62,7 @@ Public Class frmQDAS
             stItemArray = Split(stName, "-")
             ' Only the part before the first "-" is kept. For example, "Bracket-02" gives
             ' "Bracket"; a title with no "-" is kept whole.
-            stItem = stItemArray(0)
-            txt_qdas_name.Text = stItem
+            txt_qdas_name.Text = stItemArray(0)
 
         Else
 

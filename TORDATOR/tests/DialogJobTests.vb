@@ -111,7 +111,7 @@ Public Class DialogJobTests
         File.WriteAllText(prefDataDir & "\user.csv", "Gruppe;Werkzeug;0-10;10-100" & vbLf & "Werk 1;;0.1;0.2" & vbLf & "Werk 2;;0.3;0.4" & vbLf)
         WritePrivateProfileString("General", "userTolTable", "user.csv", prefIniFile)
         Reload()
-        Doc.AddCustomInfo3("", "TORDATOR_GenTol", 30, "DIN ISO 2768-1 c")
+        Doc.AddCustomInfo3("", "TORDATOR_GenTol", SwConst.swCustomInfoType_e.swCustomInfoText, "DIN ISO 2768-1 c")
         Dim items As String() = Nothing, shown As String = Nothing
         Using New DialogCloser(Sub(f)
                                    Dim g = DirectCast(f, frmGenTol)
@@ -132,7 +132,7 @@ Public Class DialogJobTests
     <Fact>
     Public Sub SettingsAreSavedAndReadBackAtTheNextStart()
         Dim tool = TestHost.Start("flags.drw")
-        Doc.AddCustomInfo3("", "Benennung", 30, "Halter")
+        Doc.AddCustomInfo3("", "Benennung", SwConst.swCustomInfoType_e.swCustomInfoText, "Halter")
         pref_QDAS_Dir = "C:\qdas"
         pref_QDAS_name = "teil"
         Dim before As String = Nothing

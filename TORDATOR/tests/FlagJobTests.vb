@@ -311,7 +311,7 @@ Public Class FlagJobTests
     <Fact>
     Public Sub DeletingFlagPropertiesFromANumberKeepsTheLowerOnesAndTheCounter()
         TestHost.Start("report.drw")
-        Doc.AddCustomInfo3("", "FLAG_Counter", 30, "6")
+        Doc.AddCustomInfo3("", "FLAG_Counter", SwConst.swCustomInfoType_e.swCustomInfoText, "6")
         delAllFlagProps(Doc, 4)
         Assert.Equal({"FLAG_1", "FLAG_2", "FLAG_3", "FLAG_Counter"}, Doc.GetCustomInfoNames2("").Where(Function(n) n.StartsWith("FLAG_")).OrderBy(Function(n) n).ToArray())
     End Sub

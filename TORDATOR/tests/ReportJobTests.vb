@@ -262,7 +262,7 @@ Public Class ReportJobTests
         ' Marken 7-47 sind Funktionsmarken mit Text: mit Marke 1 sind es 42, mehr als die 40 Zeilen der zwei
         ' Funktionsblätter der Vorlage.
         For n = 7 To 47
-            theApp.ActiveDoc.AddCustomInfo3("", "FLAG_" & n, 30, "Funktion|#F" & n & "|*|*|*|" & n)
+            theApp.ActiveDoc.AddCustomInfo3("", "FLAG_" & n, SwConst.swCustomInfoType_e.swCustomInfoText, "Funktion|#F" & n & "|*|*|*|" & n)
         Next
         prefReportFileType = "excel"
         tool.anReport()

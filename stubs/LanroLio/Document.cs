@@ -17,7 +17,7 @@ namespace LanroLio
         internal readonly List<CustomProp> Props = new List<CustomProp>();
         internal CustomProp Prop(string config, string name) =>
             Props.Find(p => p.Config == (config ?? "") && string.Equals(p.Name, name, StringComparison.OrdinalIgnoreCase));
-        internal void SetProp(string config, string name, string value, int type = 30)
+        internal void SetProp(string config, string name, string value, int type = (int)swCustomInfoType_e.swCustomInfoText)
         {
             var p = Prop(config, name);
             if (p == null) Props.Add(p = new CustomProp { Config = config ?? "", Name = name, Type = type });

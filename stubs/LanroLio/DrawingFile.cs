@@ -88,7 +88,7 @@ namespace LanroLio
                 switch (r.Kind)
                 {
                     case "prop":
-                        (r.S("model") == "" ? doc : doc.GetModel(r.S("model"))).SetProp(r.S("config"), r.S("name"), r.S("value"), r.I("type", 30));
+                        (r.S("model") == "" ? doc : doc.GetModel(r.S("model"))).SetProp(r.S("config"), r.S("name"), r.S("value"), r.I("type", (int)swCustomInfoType_e.swCustomInfoText));
                         break;
                     case "pref": doc.Prefs[r.I("id")] = r.I("value"); break;
                     case "layer":
@@ -202,9 +202,9 @@ namespace LanroLio
         internal static void Write(string file, ModelDoc2 doc)
         {
             var w = new List<string> { "# drawing of the CAD stand-in (format: stubs/LanroLio/DrawingFile.cs)" };
-            foreach (var p in doc.Props) w.Add(L("prop", "name", p.Name, "value", p.Value, "config", NZ(p.Config), "type", p.Type == 30 ? null : (object)p.Type));
+            foreach (var p in doc.Props) w.Add(L("prop", "name", p.Name, "value", p.Value, "config", NZ(p.Config), "type", p.Type == (int)swCustomInfoType_e.swCustomInfoText ? null : (object)p.Type));
             foreach (var m in doc.Models)
-                foreach (var p in m.Value.Props) w.Add(L("prop", "model", m.Key, "name", p.Name, "value", p.Value, "config", NZ(p.Config), "type", p.Type == 30 ? null : (object)p.Type));
+                foreach (var p in m.Value.Props) w.Add(L("prop", "model", m.Key, "name", p.Name, "value", p.Value, "config", NZ(p.Config), "type", p.Type == (int)swCustomInfoType_e.swCustomInfoText ? null : (object)p.Type));
             foreach (var p in doc.Prefs) w.Add(L("pref", "id", p.Key, "value", p.Value));
             foreach (var l in doc.Layers) w.Add(L("layer", "name", l.Name, "desc", NZ(l.Description), "visible", l.Visible ? null : "0", "current", B(l.Name == doc.CurrentLayer)));
             foreach (var b in doc.Blocks)
